@@ -367,7 +367,7 @@ Module IconMod
                     returnBitmap = New Bitmap(maxIconSize, maxIconSize)
                     Dim newGraphics As Graphics = Graphics.FromImage(returnBitmap)
                     newGraphics.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
-                    newGraphics.DrawImage(IconConverter.IconToAlphaBitmap(iconBuffer), 0, 0, returnBitmap.Width, returnBitmap.Height)
+                    newGraphics.DrawImage(TKageyu.Utils.IconConverter.IconToAlphaBitmap(iconBuffer), 0, 0, returnBitmap.Width, returnBitmap.Height)
                     writeDebugLog("Icon small end:" & filename)
                 End If
             End If

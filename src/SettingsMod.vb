@@ -4,6 +4,22 @@ Imports System.Xml
 Imports System.IO
 
 Module SettingsMod
+    ''' <summary>
+    ''' Sets every setting, to its default value when toDefaults is True, else to its own value, so
+    ''' that a save writes each one. Mono writes a setting still at its default as an empty value,
+    ''' which then reads back wrong, and its Reset does the same.
+    ''' </summary>
+    Sub setAllSettings(ByVal toDefaults As Boolean)
+        For Each setting As System.Configuration.SettingsProperty In My.Settings.Properties
+            If Not toDefaults Then
+                My.Settings(setting.Name) = My.Settings(setting.Name)
+            ElseIf setting.DefaultValue Is Nothing Then
+                My.Settings(setting.Name) = Nothing
+            Else
+                My.Settings(setting.Name) = TypeDescriptor.GetConverter(setting.PropertyType).ConvertFromInvariantString(CStr(setting.DefaultValue))
+            End If
+        Next
+    End Sub
     Function getSettingsForKey(ByVal key As String) As HashMap
         Dim settings As New HashMap
         Try
@@ -168,7 +184,19 @@ Module SettingsMod
         Return returnHash
     End Function
     Function publishRemote(ByVal currentKeySetting As HashMap) As String
-
+        ' The settings map has no KEY. ProgramKeys are keyed by the executable's name without its
+        ' extension (see frmProgramList.addProgram), so the remote is published under that name,
+        ' taken from PATH, and downloads back under the same key. The description is the fallback.
+        Dim programName As String = ""
+        If currentKeySetting("PATH") <> "" Then
+            programName = Utils.GetFileNameFromPath(CStr(currentKeySetting("PATH")), True)
+        End If
+        If programName = "" Then programName = CStr(currentKeySetting("DESCRIPTION"))
+        Dim remote As New HashMap
+        remote.setValue(programName, currentKeySetting)
+        Dim urlString As String = "MOD=PUBLISH_REMOTE&OSTypeID=1&REMOTE=" & URLEncode(serializeHashtable(remote))
+        ' The server answers the new product ID as plain text, or "" when it cannot be reached.
+        Return HTTPSend("https://remotes.example/serverapp/", urlString).Trim
     End Function
     Sub checkForNewRemotes(Optional ByVal PID As String = "")
         Dim urlString As String = "MOD=CHECK_REMOTE_UPDATES&OSTypeID=1"

@@ -135,6 +135,33 @@ Module Utils
         End While
         Return theURL
     End Function
+    ''' <summary>
+    ''' Posts data, already form-encoded (name=value&amp;...), to url and returns the answer's text.
+    ''' Returns "" when the server cannot be reached or answers with an error status.
+    ''' </summary>
+    Public Function HTTPSend(ByVal url As String, ByVal data As String) As String
+        Try
+            Dim body As Byte() = Encoding.UTF8.GetBytes(data)
+            Dim request As System.Net.HttpWebRequest = CType(System.Net.WebRequest.Create(url), System.Net.HttpWebRequest)
+            request.Method = "POST"
+            request.ContentType = "application/x-www-form-urlencoded"
+            request.ContentLength = body.Length
+            request.Timeout = 10000
+            ' Send the body at once instead of waiting for a "100 Continue" the server may not send.
+            request.ServicePoint.Expect100Continue = False
+            Dim requestStream As System.IO.Stream = request.GetRequestStream()
+            requestStream.Write(body, 0, body.Length)
+            requestStream.Close()
+            Dim response As System.Net.WebResponse = request.GetResponse()
+            Dim reader As New System.IO.StreamReader(response.GetResponseStream())
+            Dim retVal As String = reader.ReadToEnd()
+            reader.Close()
+            response.Close()
+            Return retVal
+        Catch ex As Exception
+            Return ""
+        End Try
+    End Function
 
     Dim nIndex As Object = 0, DEBUG_MODE As Object = True
     Sub debugPrint(ByVal str As String)

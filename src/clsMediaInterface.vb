@@ -90,6 +90,8 @@ Public Class clsMediaInterface
         ' The poller runs in a single-threaded apartment, so the iTunes COM object, created lazily
         ' from this thread during polling, lives in an STA apartment.
         pollingThread.SetApartmentState(Threading.ApartmentState.STA)
+        ' A background thread does not keep the program running after it exits.
+        pollingThread.IsBackground = True
         pollingThread.Start()
 
 

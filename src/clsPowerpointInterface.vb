@@ -71,6 +71,8 @@ Public Class clsPowerpointInterface
         pollingThread = New Threading.Thread(AddressOf Me.backgroundPollingRunner)
         ' PowerPoint automation is run from a single-threaded COM apartment.
         pollingThread.SetApartmentState(Threading.ApartmentState.STA)
+        ' A background thread does not keep the program running after it exits.
+        pollingThread.IsBackground = True
         pollingThread.Start()
 
         writeDebugLog("Thread Started")
@@ -1007,7 +1009,9 @@ skip:
 
             Dim outString As New Text.StringBuilder
             Dim i As Integer
-            For i = 1 To slideIndexHash.Count
+            ' Keys are real slide indices and hidden slides have none, so those are skipped.
+            For i = 1 To totalSlides
+                If Not slideIndexHash.ContainsKey(i) Then Continue For
                 Dim index As String = (CType(slideIndexHash(i), String))
                 Dim title As String = (CType(slideInfoHash(i), String))
                 If outString.Length > 0 Then
@@ -1198,9 +1202,7 @@ skip:
     ''' </summary>
     Private Function createPowerpointObject() As Object
         Try
-            Dim pptType As Type = Type.GetTypeFromProgID("PowerPoint.Application")
-
-            Return Activator.CreateInstance(pptType)
+            Return CreateObject("PowerPoint.Application")
  
         Catch ex As Exception
 

@@ -1,3 +1,4 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmMain
     Inherits System.Windows.Forms.Form
 
@@ -65,4 +66,29 @@ Partial Class frmMain
     Friend WithEvents TabPage5 As System.Windows.Forms.TabPage
     Friend WithEvents cmdSelectApplicationDir As System.Windows.Forms.Button
     Friend WithEvents txtApplicationDir As System.Windows.Forms.TextBox
+    Friend WithEvents mnuNonUSKeyboard As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CheckForUpdatesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents radioUsePinnedApplications As System.Windows.Forms.RadioButton
+    Friend WithEvents lblUACLabel As System.Windows.Forms.Label
+    Friend WithEvents lblUACStatus As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents lblConnectionCount As System.Windows.Forms.Label
+    Friend WithEvents PresentationTimer As System.Windows.Forms.Timer
+    Friend WithEvents closeNotificationTimer As System.Windows.Forms.Timer
+    Friend WithEvents windowShowingTimer As System.Windows.Forms.Timer
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
 End Class
