@@ -98,19 +98,19 @@ Public Class frmNewHotkey
             End If
         End If
 
-        ' The dialog hides, with canceled False, only when the chosen mode has non-empty input;
+        ' The dialog closes, with canceled False, only when the chosen mode has non-empty input;
         ' otherwise it stays open.
         If hasErrors Then
             canceled = False
-            Me.Hide()
+            Me.Close()
         End If
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
-        ' Hide rather than Close keeps the form alive so the caller can still read canceled and
-        ' the data after ShowDialog returns.
+        ' Closing a dialog shown with ShowDialog does not dispose it, so the caller can still read
+        ' canceled and the data. (Mono leaves the caller disabled after a dialog that only hides.)
         canceled = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub saveHotKey()

@@ -27,7 +27,7 @@ Partial Class frmTabletWorkspace
         'frmTabletWorkspace
         '
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
-        Me.BackColor = System.Drawing.Color.DodgerBlue
+        Me.BackColor = System.Drawing.Color.Magenta
         Me.ClientSize = New System.Drawing.Size(400, 300)
         Me.ControlBox = False
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
@@ -36,6 +36,7 @@ Partial Class frmTabletWorkspace
         Me.Name = "frmTabletWorkspace"
         Me.ShowIcon = False
         Me.ShowInTaskbar = False
+        Me.TransparencyKey = System.Drawing.Color.Magenta
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "Tablet Workspace"
         Me.ResumeLayout(False)

@@ -1,7 +1,7 @@
 ''' <summary>
-''' The outline of the tablet's area on the screen. Only a border is shown: the form's region is
-''' cut to a frame, so the inside is see-through and the pen's clicks land on the windows below.
-''' frmMain sizes and places it, so StartPosition is Manual.
+''' The outline of the tablet's area on the screen. Only a border is drawn: the rest of the form is
+''' its TransparencyKey colour, which Windows leaves see-through and click-through, so the pen's
+''' clicks land on the windows below. frmMain sizes and places it, so StartPosition is Manual.
 ''' </summary>
 Public Class frmTabletWorkspace
 
@@ -18,8 +18,8 @@ Public Class frmTabletWorkspace
     End Property
 
     ''' <summary>
-    ''' Topmost through the window style rather than the TopMost property, which would activate
-    ''' the form when it is shown.
+    ''' Topmost through the window style rather than the TopMost property, whose SetWindowPos can
+    ''' activate the form when it is shown.
     ''' </summary>
     Protected Overrides ReadOnly Property CreateParams() As CreateParams
         Get
@@ -29,10 +29,15 @@ Public Class frmTabletWorkspace
         End Get
     End Property
 
+    Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+        MyBase.OnPaint(e)
+        Using borderPen As New Pen(Color.DodgerBlue, BORDER_WIDTH)
+            e.Graphics.DrawRectangle(borderPen, BORDER_WIDTH \ 2, BORDER_WIDTH \ 2, Me.ClientSize.Width - BORDER_WIDTH, Me.ClientSize.Height - BORDER_WIDTH)
+        End Using
+    End Sub
+
     Protected Overrides Sub OnSizeChanged(ByVal e As EventArgs)
         MyBase.OnSizeChanged(e)
-        Dim frame As New Region(New Rectangle(0, 0, Me.Width, Me.Height))
-        frame.Exclude(New Rectangle(BORDER_WIDTH, BORDER_WIDTH, Me.Width - 2 * BORDER_WIDTH, Me.Height - 2 * BORDER_WIDTH))
-        Me.Region = frame
+        Me.Invalidate()
     End Sub
 End Class

@@ -91,12 +91,31 @@ Public Class ServerFixture
     End Function
 
     ''' <summary>
+    ''' Clicks a button or menu that may open a modal dialog, without waiting for it to close.
+    ''' </summary>
+    Public Sub Press(ByVal item As Func(Of Object))
+        Form.BeginInvoke(New Action(Sub() CallByName(item(), "PerformClick", CallType.Method)))
+    End Sub
+
+    ''' <summary>
+    ''' Answers the message box that is showing with the button for answer and gives its text.
+    ''' </summary>
+    Public Function AnswerMessageBox(ByVal answer As DialogResult) As String
+        Return WithDialog(Of Form, String)(Function(box)
+                                               Dim text As String = CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
+                                               CType(box.GetType().GetField("buttons", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box), Button()) _
+                                                   .First(Function(b) b IsNot Nothing AndAlso b.DialogResult = answer).PerformClick()
+                                               Return text
+                                           End Function, "MessageBoxForm")
+    End Function
+
+    ''' <summary>
     ''' Waits for a modal dialog that a click opened, then hands it to work on the UI thread.
     ''' </summary>
-    Public Function WithDialog(Of TForm As Form, TResult)(ByVal work As Func(Of TForm, TResult)) As TResult
+    Public Function WithDialog(Of TForm As Form, TResult)(ByVal work As Func(Of TForm, TResult), Optional ByVal typeName As String = Nothing) As TResult
         Dim deadline As Date = Now.AddSeconds(10)
         Do
-            Dim dialog As TForm = Ui(Function() Application.OpenForms.OfType(Of TForm)().FirstOrDefault(Function(f) f.Visible))
+            Dim dialog As TForm = Ui(Function() Application.OpenForms.OfType(Of TForm)().FirstOrDefault(Function(f) f.Visible And (typeName Is Nothing OrElse f.GetType().Name = typeName)))
             If dialog IsNot Nothing Then Return Ui(Function() work(dialog))
             If Now > deadline Then Throw New TimeoutException("no " & GetType(TForm).Name & " opened")
             Thread.Sleep(100)
