@@ -62,6 +62,13 @@ Public Class ServerFixture
         Return Ui(Function() GetType(frmMain).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Public).Invoke(Form, args))
     End Function
 
+    ''' <summary>
+    ''' Starts one of the window's own private members that opens a modal dialog, without waiting.
+    ''' </summary>
+    Public Sub StartCall(ByVal name As String, ParamArray args() As Object)
+        Form.BeginInvoke(New Action(Sub() GetType(frmMain).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Form, args)))
+    End Sub
+
     Public Function FormField(ByVal name As String) As Object
         Return GetType(frmMain).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Form)
     End Function
@@ -104,7 +111,7 @@ Public Class ServerFixture
         Return WithDialog(Of Form, String)(Function(box)
                                                Dim text As String = CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
                                                CType(box.GetType().GetField("buttons", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box), Button()) _
-                                                   .First(Function(b) b IsNot Nothing AndAlso b.DialogResult = answer).PerformClick()
+                                                   .First(Function(b) b IsNot Nothing AndAlso b.Text = answer.ToString()).PerformClick()
                                                Return text
                                            End Function, "MessageBoxForm")
     End Function
@@ -121,6 +128,17 @@ Public Class ServerFixture
             Thread.Sleep(100)
         Loop
     End Function
+
+    ''' <summary>
+    ''' Closes every dialog a failed test may have left open, innermost first.
+    ''' </summary>
+    Public Sub CloseDialogs()
+        Do
+            Dim dialog As Form = Ui(Function() Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f IsNot Form And f.Visible))
+            If dialog Is Nothing Then Return
+            Ui(Sub() dialog.Close())
+        Loop
+    End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Helper.Dispose()
