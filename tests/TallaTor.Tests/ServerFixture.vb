@@ -108,12 +108,14 @@ Public Class ServerFixture
     ''' Answers the message box that is showing with the button for answer and gives its text.
     ''' </summary>
     Public Function AnswerMessageBox(ByVal answer As DialogResult) As String
-        Return WithDialog(Of Form, String)(Function(box)
+        AnswerMessageBox = WithDialog(Of Form, String)(Function(box)
                                                Dim text As String = CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
                                                CType(box.GetType().GetField("buttons", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box), Button()) _
                                                    .First(Function(b) b IsNot Nothing AndAlso b.Text = answer.ToString()).PerformClick()
                                                Return text
                                            End Function, "MessageBoxForm")
+        ' The window's thread goes on after the box closes; this waits for it.
+        Ui(Function() True)
     End Function
 
     ''' <summary>
