@@ -129,7 +129,7 @@ Module Utils
                 Case Else
                     ' all others hex-escaped
                     theURL = Left(theURL, charIndex - 1) & "%" & _
-                    Hex(charNumber) & Mid(theURL, charIndex + 1)
+                    Hex(charNumber).PadLeft(2, "0"c) & Mid(theURL, charIndex + 1)
             End Select
             charIndex = charIndex - 1
         End While
