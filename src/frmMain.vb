@@ -462,6 +462,7 @@ Partial Public Class frmMain
         fillSettings()
         lblName.Text = Environment.MachineName
         lblVersion.Text = My.Application.Info.Version.ToString(3)
+        ' The window opens at start; the designer leaves it minimized.
         Me.WindowState = FormWindowState.Normal
 
         startServer()

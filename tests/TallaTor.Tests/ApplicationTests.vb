@@ -9,11 +9,8 @@ Public Class ApplicationTests
     <Fact>
     Public Sub LauncherListsProgramsWithIconsAndRunsTheChosenOne()
         Dim launcher As String = Path.Combine(server.DataDir, "launcher")
-        Directory.CreateDirectory(launcher)
+        Dim script As String = server.MarkerProgram(launcher, "marker.exe")
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TallaTor.exe"), Path.Combine(launcher, "Iconic.exe"))
-        Dim script As String = Path.Combine(launcher, "marker.exe")
-        File.WriteAllText(script, "#!/bin/sh" & vbLf & "touch """ & script & ".ran""" & vbLf)
-        Process.Start("chmod", "+x """ & script & """").WaitForExit()
         server.Ui(Sub()
                       server.Form.txtApplicationDir.Text = launcher
                       server.Form.radioUseApplicationsFromDir.Checked = True
@@ -30,11 +27,7 @@ Public Class ApplicationTests
                 Assert.Equal("", rows(1)(2))
 
                 client.Send("RUNPROGRAM", rows(1)(1))
-                Dim deadline As Date = Now.AddSeconds(10)
-                While Not File.Exists(script & ".ran") And Now < deadline
-                    Thread.Sleep(100)
-                End While
-                Assert.True(File.Exists(script & ".ran"))
+                Assert.True(server.HasRun(script))
             End Using
         Finally
             server.Ui(Sub()

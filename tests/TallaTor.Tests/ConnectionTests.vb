@@ -23,10 +23,7 @@ Public Class ConnectionTests
 
     <Fact>
     Public Sub ConnectChecksPasswordAndProtocolVersion()
-        server.WaitForNoClients()
-        TallaTor.My.MySettings.Default.Pass = "secret"
-        server.CallForm("startServer")
-        Try
+        server.WithPassword("secret", Sub()
             Using client As New TestClient(ServerFixture.PORT)
                 client.Send("CONNECT", "", "4", "1")
                 Assert.Equal({"CONNECTED", "NO", "WIN", Environment.MachineName, "Please enter a password"}, client.Expect("CONNECTED").Take(5))
@@ -41,10 +38,7 @@ Public Class ConnectionTests
                 Assert.Equal("4", answer(6))
                 Assert.NotNull(client.Expect("HOTKEYS"))
             End Using
-        Finally
-            TallaTor.My.MySettings.Default.Pass = ""
-            server.CallForm("startServer")
-        End Try
+                                      End Sub)
     End Sub
 
     <Fact>
@@ -80,10 +74,7 @@ Public Class ConnectionTests
 
     <Fact>
     Public Sub TwoClientsEachGetTheirOwnAnswers()
-        server.WaitForNoClients()
-        TallaTor.My.MySettings.Default.Pass = "pw"
-        server.CallForm("startServer")
-        Try
+        server.WithPassword("pw", Sub()
             Using first As New TestClient(ServerFixture.PORT), second As New TestClient(ServerFixture.PORT)
                 first.Send("CONNECT", "wrong", "4", "1")
                 second.Send("CONNECT", "pw", "4", "1")
@@ -91,9 +82,6 @@ Public Class ConnectionTests
                 Assert.Equal("YES", second.Expect("CONNECTED")(1))
                 Assert.Null(first.Expect("CONNECTED", 1000))
             End Using
-        Finally
-            TallaTor.My.MySettings.Default.Pass = ""
-            server.CallForm("startServer")
-        End Try
+                                      End Sub)
     End Sub
 End Class

@@ -77,17 +77,11 @@ Public Class GestureTabletTests
 
     <Fact>
     Public Sub GestureMappedToAProgramStartsIt()
-        Dim program As String = Path.Combine(server.DataDir, "gesture.sh")
-        File.WriteAllText(program, "#!/bin/sh" & vbLf & "touch """ & program & ".ran""" & vbLf)
-        Process.Start("chmod", "+x """ & program & """").WaitForExit()
+        Dim program As String = server.MarkerProgram(server.DataDir, "gesture.sh")
         saveHotkeys(hotkey("FOURFINGERPINCH", program, True))
         Using client As TestClient = server.Connected()
             client.Send("GESTURE", "FOURFINGERPINCH")
-            Dim deadline As Date = Now.AddSeconds(10)
-            While Not File.Exists(program & ".ran") And Now < deadline
-                Thread.Sleep(100)
-            End While
-            Assert.True(File.Exists(program & ".ran"))
+            Assert.True(server.HasRun(program))
         End Using
     End Sub
 

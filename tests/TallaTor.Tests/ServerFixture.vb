@@ -74,6 +74,25 @@ Public Class ServerFixture
     End Function
 
     ''' <summary>
+    ''' A program (a shell script) that leaves a file beside itself when it runs.
+    ''' </summary>
+    Public Function MarkerProgram(ByVal folder As String, ByVal name As String) As String
+        Directory.CreateDirectory(folder)
+        Dim program As String = Path.Combine(folder, name)
+        File.WriteAllText(program, "#!/bin/sh" & vbLf & "touch """ & program & ".ran""" & vbLf)
+        Process.Start("chmod", "+x """ & program & """").WaitForExit()
+        Return program
+    End Function
+
+    Public Function HasRun(ByVal program As String) As Boolean
+        Dim deadline As Date = Now.AddSeconds(10)
+        While Not File.Exists(program & ".ran") And Now < deadline
+            Thread.Sleep(100)
+        End While
+        Return File.Exists(program & ".ran")
+    End Function
+
+    ''' <summary>
     ''' Waits until the server has seen every client leave, so that the next test starts alone.
     ''' </summary>
     Public Sub WaitForNoClients()
@@ -84,6 +103,21 @@ Public Class ServerFixture
         End While
         Thread.Sleep(200)
         Helper.Drain()
+    End Sub
+
+    ''' <summary>
+    ''' Runs work with the server restarted on a saved password, then goes back to none.
+    ''' </summary>
+    Public Sub WithPassword(ByVal password As String, ByVal work As Action)
+        WaitForNoClients()
+        TallaTor.My.MySettings.Default.Pass = password
+        CallForm("startServer")
+        Try
+            work()
+        Finally
+            TallaTor.My.MySettings.Default.Pass = ""
+            CallForm("startServer")
+        End Try
     End Sub
 
     ''' <summary>
