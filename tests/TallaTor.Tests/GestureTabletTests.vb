@@ -47,6 +47,8 @@ Public Class GestureTabletTests
                                                         dialog.cmdOK.PerformClick()
                                                         Return True
                                                     End Function)
+        Dim rowData As Reflection.FieldInfo = GetType(frmHotKeys).GetField("rowData", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Assert.True(server.Eventually(Function() server.Ui(Function() CType(rowData.GetValue(Application.OpenForms.OfType(Of frmHotKeys)().First()), String())(6) <> "")))
         server.WithDialog(Of frmHotKeys, Boolean)(Function(screen)
                                                       screen.cmdOK.PerformClick()
                                                       Return True

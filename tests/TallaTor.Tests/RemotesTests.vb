@@ -63,6 +63,7 @@ Public Class RemotesTests
                                                             dialog.radioScript.Checked = True
                                                             dialog.txtCode.Text = "WScript.Echo 1"
                                                         End Sub)
+        Assert.True(server.Eventually(Function() server.Ui(Function() Application.OpenForms.OfType(Of frmMediaKeys)().First().txtCustom1.Text <> "")))
         Assert.Equal("SCRIPT", server.WithDialog(Of frmMediaKeys, String)(Function(editor)
                                                                               editor.txtHotkeyName1.Text = "Run"
                                                                               Dim shown As String = editor.txtCustom1.Text
@@ -139,6 +140,7 @@ Public Class RemotesTests
                                                           setup.cmdDone.PerformClick()
                                                           Return True
                                                       End Function)
+        Assert.True(server.Eventually(Function() CType(getSettingsForKey("ProgramKeys")("player"), HashMap).ContainsKey("PID")))
         Dim productID As String = CStr(CType(getSettingsForKey("ProgramKeys")("player"), HashMap)("PID"))
         Assert.Matches("^[0-9]+$", productID)
 
@@ -151,6 +153,8 @@ Public Class RemotesTests
         server.Press(Function() server.Form.cmdProgramSetup)
         server.WithDialog(Of frmProgramList, Boolean)(Function(setup)
                                                           Assert.True(setup.listProgramsManaged.GetItemChecked(0))
+                                                          ' Turning a remote off is saved when its row is selected.
+                                                          setup.listProgramsManaged.SelectedIndex = -1
                                                           setup.listProgramsManaged.SetItemChecked(0, False)
                                                           setup.listProgramsManaged.SelectedIndex = 0
                                                           setup.listPrograms.SelectedItem = "Player"
@@ -162,8 +166,8 @@ Public Class RemotesTests
                                                           setup.cmdDone.PerformClick()
                                                           Return True
                                                       End Function)
+        Assert.True(server.Eventually(Function() Not getSettingsForKey("ProgramKeys").ContainsKey("player")))
         Assert.False(CBool(CType(getSettingsForKey("ProgramKeysManaged")("player"), HashMap)("Active")))
-        Assert.False(getSettingsForKey("ProgramKeys").ContainsKey("player"))
     End Sub
 
     <Fact>

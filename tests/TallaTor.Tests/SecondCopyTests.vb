@@ -63,4 +63,14 @@ Public Class SecondCopyTests
             Next
         End Try
     End Sub
+
+    <Fact>
+    Public Sub ExitTellsTheInputHelperAndEndsTheProgram()
+        Using program As New ServerFixture()
+            program.Press(Function() program.Form.ExitToolStripMenuItem)
+            Assert.Equal("END", program.Helper.NextEvent())
+            Assert.True(program.Exits())
+            Assert.Throws(Of SocketException)(Function() New TestClient(ServerFixture.PORT))
+        End Using
+    End Sub
 End Class

@@ -132,6 +132,18 @@ Public Class ServerFixture
     End Function
 
     ''' <summary>
+    ''' Whether condition comes true within a few seconds, for what runs after a dialog closes.
+    ''' </summary>
+    Public Function Eventually(ByVal condition As Func(Of Boolean)) As Boolean
+        Dim deadline As Date = Now.AddSeconds(5)
+        Do
+            If condition() Then Return True
+            If Now > deadline Then Return False
+            Thread.Sleep(100)
+        Loop
+    End Function
+
+    ''' <summary>
     ''' Clicks a button or menu that may open a modal dialog, without waiting for it to close.
     ''' </summary>
     Public Sub Press(ByVal item As Func(Of Object))
@@ -148,8 +160,6 @@ Public Class ServerFixture
                                                    .First(Function(b) b IsNot Nothing AndAlso b.Text = answer.ToString()).PerformClick()
                                                Return text
                                            End Function, "MessageBoxForm")
-        ' The window's thread goes on after the box closes; this waits for it.
-        Ui(Function() True)
     End Function
 
     ''' <summary>
@@ -159,7 +169,18 @@ Public Class ServerFixture
         Dim deadline As Date = Now.AddSeconds(10)
         Do
             Dim dialog As TForm = Ui(Function() Application.OpenForms.OfType(Of TForm)().FirstOrDefault(Function(f) f.Visible And (typeName Is Nothing OrElse f.GetType().Name = typeName)))
-            If dialog IsNot Nothing Then Return Ui(Function() work(dialog))
+            If dialog IsNot Nothing Then
+                WithDialog = Ui(Function() work(dialog))
+                ' When the work closed the dialog, wait until the code that opened it goes on: the
+                ' dialog's loop ends on the next message, and the one after runs past it.
+                Dim closing As Date = Now.AddMilliseconds(1500)
+                While Ui(Function() dialog.Visible) And Now < closing
+                    Thread.Sleep(50)
+                End While
+                Ui(Function() True)
+                Ui(Function() True)
+                Return WithDialog
+            End If
             If Now > deadline Then Throw New TimeoutException("no " & GetType(TForm).Name & " opened")
             Thread.Sleep(100)
         Loop
@@ -176,12 +197,21 @@ Public Class ServerFixture
         Loop
     End Sub
 
+    ''' <summary>
+    ''' Whether the window's thread ends, as the program does when it exits.
+    ''' </summary>
+    Public Function Exits() As Boolean
+        Return uiThread.Join(20000)
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Helper.Dispose()
-        CallForm("stopServer")
-        CallForm("stopBonjour")
-        Ui(Sub() Form.Close())
-        uiThread.Join(10000)
+        If uiThread.IsAlive Then
+            CallForm("stopServer")
+            CallForm("stopBonjour")
+            Ui(Sub() Form.Close())
+            uiThread.Join(10000)
+        End If
         Try
             Directory.Delete(DataDir, True)
         Catch ex As IOException

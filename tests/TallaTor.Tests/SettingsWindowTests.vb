@@ -57,7 +57,7 @@ Public Class SettingsWindowTests
         Assert.Equal(9, TallaTor.My.MySettings.Default.PointerAccelerationAir)
         server.Press(Function() server.Form.ResetSettingsToolStripMenuItem)
         Assert.Contains("reset all settings", server.AnswerMessageBox(DialogResult.Yes))
-        Assert.Equal(5, server.Ui(Function() server.Form.trackAccelerationAir.Value))
+        Assert.True(server.Eventually(Function() server.Ui(Function() server.Form.trackAccelerationAir.Value) = 5))
         TallaTor.My.MySettings.Default.Reload()
         Assert.Equal(5, TallaTor.My.MySettings.Default.PointerAccelerationAir)
         Assert.Equal("0", TallaTor.My.MySettings.Default.UseIP)
@@ -86,7 +86,7 @@ Public Class SettingsWindowTests
         TallaTor.My.MySettings.Default.SkipUpdate = ""
         server.Press(Function() server.Form.CheckForUpdatesToolStripMenuItem)
         Assert.Contains("1.2.0 is available", server.AnswerMessageBox(DialogResult.No))
-        Assert.Equal("1.2.0", TallaTor.My.MySettings.Default.SkipUpdate)
+        Assert.True(server.Eventually(Function() TallaTor.My.MySettings.Default.SkipUpdate = "1.2.0"))
         server.Press(Function() server.Form.CheckForUpdatesToolStripMenuItem)
         Assert.Equal("Your server is up to date", server.AnswerMessageBox(DialogResult.OK))
     End Sub
