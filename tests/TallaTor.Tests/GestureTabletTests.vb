@@ -35,24 +35,21 @@ Public Class GestureTabletTests
     Public Sub HotKeySetupScreenMapsAGestureThatTheClientIsOffered()
         saveHotkeys()
         server.Press(Function() server.Form.cmdShowHotkeys)
-        server.WithDialog(Of frmHotKeys, Boolean)(Function(screen)
-                                                      Dim keysButton As Button = screen.Controls.OfType(Of Button)().First(Function(b) b.Text = "Keys..." AndAlso CInt(b.Tag) = 6)
-                                                      screen.BeginInvoke(New Action(AddressOf keysButton.PerformClick))
-                                                      Return True
-                                                  End Function)
-        server.WithDialog(Of frmNewHotkey, Boolean)(Function(dialog)
-                                                        dialog.radioKeyboard.Checked = True
-                                                        dialog.chkCtrl.Checked = True
-                                                        dialog.cmbKeys.Text = "C"
-                                                        dialog.cmdOK.PerformClick()
-                                                        Return True
-                                                    End Function)
+        server.InDialog(Of frmHotKeys)(Sub(screen)
+                                           Dim keysButton As Button = screen.Controls.OfType(Of Button)().First(Function(b) b.Text = "Keys..." AndAlso CInt(b.Tag) = 6)
+                                           screen.BeginInvoke(New Action(AddressOf keysButton.PerformClick))
+                                       End Sub)
+        server.InDialog(Of frmNewHotkey)(Sub(dialog)
+                                             dialog.radioKeyboard.Checked = True
+                                             dialog.chkCtrl.Checked = True
+                                             dialog.cmbKeys.Text = "C"
+                                             dialog.cmdOK.PerformClick()
+                                         End Sub)
         Dim rowData As Reflection.FieldInfo = GetType(frmHotKeys).GetField("rowData", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Assert.True(server.Eventually(Function() server.Ui(Function() CType(rowData.GetValue(Application.OpenForms.OfType(Of frmHotKeys)().First()), String())(6) <> "")))
-        server.WithDialog(Of frmHotKeys, Boolean)(Function(screen)
-                                                      screen.cmdOK.PerformClick()
-                                                      Return True
-                                                  End Function)
+        server.InDialog(Of frmHotKeys)(Sub(screen)
+                                           screen.cmdOK.PerformClick()
+                                       End Sub)
 
         Using client As New TestClient(ServerFixture.PORT)
             server.WaitForNoClients()

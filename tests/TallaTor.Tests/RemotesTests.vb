@@ -85,16 +85,14 @@ Public Class RemotesTests
     End Sub
 
     Private Sub pickKeys(ByVal button As Func(Of frmMediaKeys, Button), ByVal fill As Action(Of frmNewHotkey))
-        server.WithDialog(Of frmMediaKeys, Boolean)(Function(editor)
-                                                        editor.TabControl1.SelectedTab = CType(button(editor).Parent, TabPage)
-                                                        editor.BeginInvoke(New Action(AddressOf button(editor).PerformClick))
-                                                        Return True
-                                                    End Function)
-        server.WithDialog(Of frmNewHotkey, Boolean)(Function(dialog)
-                                                        fill(dialog)
-                                                        dialog.cmdOK.PerformClick()
-                                                        Return True
-                                                    End Function)
+        server.InDialog(Of frmMediaKeys)(Sub(editor)
+                                             editor.TabControl1.SelectedTab = CType(button(editor).Parent, TabPage)
+                                             editor.BeginInvoke(New Action(AddressOf button(editor).PerformClick))
+                                         End Sub)
+        server.InDialog(Of frmNewHotkey)(Sub(dialog)
+                                             fill(dialog)
+                                             dialog.cmdOK.PerformClick()
+                                         End Sub)
     End Sub
 
     <Fact>
@@ -130,16 +128,14 @@ Public Class RemotesTests
         saveSettingsForKey("ProgramKeysManaged", New HashMap)
 
         server.Press(Function() server.Form.cmdProgramSetup)
-        server.WithDialog(Of frmProgramList, Boolean)(Function(setup)
-                                                          setup.listPrograms.SelectedItem = "Player"
-                                                          setup.BeginInvoke(New Action(AddressOf setup.cmdShare.PerformClick))
-                                                          Return True
-                                                      End Function)
+        server.InDialog(Of frmProgramList)(Sub(setup)
+                                               setup.listPrograms.SelectedItem = "Player"
+                                               setup.BeginInvoke(New Action(AddressOf setup.cmdShare.PerformClick))
+                                           End Sub)
         server.AnswerMessageBox(DialogResult.Yes)
-        server.WithDialog(Of frmProgramList, Boolean)(Function(setup)
-                                                          setup.cmdDone.PerformClick()
-                                                          Return True
-                                                      End Function)
+        server.InDialog(Of frmProgramList)(Sub(setup)
+                                               setup.cmdDone.PerformClick()
+                                           End Sub)
         Assert.True(server.Eventually(Function() CType(getSettingsForKey("ProgramKeys")("player"), HashMap).ContainsKey("PID")))
         Dim productID As String = CStr(CType(getSettingsForKey("ProgramKeys")("player"), HashMap)("PID"))
         Assert.Matches("^[0-9]+$", productID)
@@ -151,21 +147,19 @@ Public Class RemotesTests
         Assert.True(CBool(downloaded("Active")))
 
         server.Press(Function() server.Form.cmdProgramSetup)
-        server.WithDialog(Of frmProgramList, Boolean)(Function(setup)
-                                                          Assert.True(setup.listProgramsManaged.GetItemChecked(0))
-                                                          ' Turning a remote off is saved when its row is selected.
-                                                          setup.listProgramsManaged.SelectedIndex = -1
-                                                          setup.listProgramsManaged.SetItemChecked(0, False)
-                                                          setup.listProgramsManaged.SelectedIndex = 0
-                                                          setup.listPrograms.SelectedItem = "Player"
-                                                          setup.BeginInvoke(New Action(AddressOf setup.cmdRemove.PerformClick))
-                                                          Return True
-                                                      End Function)
+        server.InDialog(Of frmProgramList)(Sub(setup)
+                                               Assert.True(setup.listProgramsManaged.GetItemChecked(0))
+                                               ' Turning a remote off is saved when its row is selected.
+                                               setup.listProgramsManaged.SelectedIndex = -1
+                                               setup.listProgramsManaged.SetItemChecked(0, False)
+                                               setup.listProgramsManaged.SelectedIndex = 0
+                                               setup.listPrograms.SelectedItem = "Player"
+                                               setup.BeginInvoke(New Action(AddressOf setup.cmdRemove.PerformClick))
+                                           End Sub)
         server.AnswerMessageBox(DialogResult.Yes)
-        server.WithDialog(Of frmProgramList, Boolean)(Function(setup)
-                                                          setup.cmdDone.PerformClick()
-                                                          Return True
-                                                      End Function)
+        server.InDialog(Of frmProgramList)(Sub(setup)
+                                               setup.cmdDone.PerformClick()
+                                           End Sub)
         Assert.True(server.Eventually(Function() Not getSettingsForKey("ProgramKeys").ContainsKey("player")))
         Assert.False(CBool(CType(getSettingsForKey("ProgramKeysManaged")("player"), HashMap)("Active")))
     End Sub

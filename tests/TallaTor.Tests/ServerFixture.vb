@@ -163,6 +163,16 @@ Public Class ServerFixture
     End Function
 
     ''' <summary>
+    ''' Waits for a modal dialog that a click opened, then does work in it on the UI thread.
+    ''' </summary>
+    Public Sub InDialog(Of TForm As Form)(ByVal work As Action(Of TForm))
+        WithDialog(Of TForm, Boolean)(Function(dialog)
+                                          work(dialog)
+                                          Return True
+                                      End Function)
+    End Sub
+
+    ''' <summary>
     ''' Waits for a modal dialog that a click opened, then hands it to work on the UI thread.
     ''' </summary>
     Public Function WithDialog(Of TForm As Form, TResult)(ByVal work As Func(Of TForm, TResult), Optional ByVal typeName As String = Nothing) As TResult
