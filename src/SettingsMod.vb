@@ -4,6 +4,9 @@ Imports System.Xml
 Imports System.IO
 
 Module SettingsMod
+    ' The remotes and update server that publishRemote, checkForNewRemotes and frmMain.checkForUpdate ask.
+    Public Const REMOTES_SERVER_URL As String = "https://remotes.example/serverapp/"
+
     ''' <summary>
     ''' Sets every setting, to its default value when toDefaults is True, else to its own value, so
     ''' that a save writes each one. Mono writes a setting still at its default as an empty value,
@@ -196,7 +199,7 @@ Module SettingsMod
         remote.setValue(programName, currentKeySetting)
         Dim urlString As String = "MOD=PUBLISH_REMOTE&OSTypeID=1&REMOTE=" & URLEncode(serializeHashtable(remote))
         ' The server answers the new product ID as plain text, or "" when it cannot be reached.
-        Return HTTPSend("https://remotes.example/serverapp/", urlString).Trim
+        Return HTTPSend(REMOTES_SERVER_URL, urlString).Trim
     End Function
     Sub checkForNewRemotes(Optional ByVal PID As String = "")
         Dim urlString As String = "MOD=CHECK_REMOTE_UPDATES&OSTypeID=1"
@@ -209,7 +212,7 @@ Module SettingsMod
                 urlString = urlString & "&LastSyncDate=" & URLEncode(My.Settings("LastRemoteUpdateDate"))
             End If
         End If
-        Dim response As String = HTTPSend("https://remotes.example/serverapp/", urlString)
+        Dim response As String = HTTPSend(REMOTES_SERVER_URL, urlString)
         ' The response is parsed with the same Program/KEY XML shape as the stored settings, so
         ' entries are keyed by the lowercased KEY.
         Dim returnHash As HashMap = deserializeToHashtable(response)

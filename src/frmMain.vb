@@ -1093,7 +1093,7 @@ Partial Public Class frmMain
     ''' user declined is kept in SkipUpdate and not offered again.
     ''' </summary>
     Public Sub checkForUpdate()
-        Dim answer() As String = HTTPSend("https://remotes.example/serverapp/", "MOD=CHECK_SERVER_VERSION&OSTypeID=1").Split(New Char() {vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+        Dim answer() As String = HTTPSend(REMOTES_SERVER_URL, "MOD=CHECK_SERVER_VERSION&OSTypeID=1").Split(New Char() {vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
         Dim newest As Version = Nothing
         If answer.Length = 0 OrElse Not Version.TryParse(answer(0).Trim(), newest) Then
             MsgBox("Unable to check for updates right now, please try again later")
