@@ -367,7 +367,10 @@ Module IconMod
                     returnBitmap = New Bitmap(maxIconSize, maxIconSize)
                     Dim newGraphics As Graphics = Graphics.FromImage(returnBitmap)
                     newGraphics.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
-                    newGraphics.DrawImage(TKageyu.Utils.IconConverter.IconToAlphaBitmap(iconBuffer), 0, 0, returnBitmap.Width, returnBitmap.Height)
+                    Using alphaBitmap As Bitmap = TKageyu.Utils.IconConverter.IconToAlphaBitmap(iconBuffer)
+                        newGraphics.DrawImage(alphaBitmap, 0, 0, returnBitmap.Width, returnBitmap.Height)
+                    End Using
+                    newGraphics.Dispose()
                     writeDebugLog("Icon small end:" & filename)
                 End If
             End If
@@ -389,7 +392,8 @@ Module IconMod
             End Try
 
             writeDebugLog("Icon large end:" & filename)
-            returnBitmap = iconBuffer.ToBitmap()
+            ' Without an icon from either lookup, Nothing is returned.
+            If iconBuffer IsNot Nothing Then returnBitmap = iconBuffer.ToBitmap()
         End If
 
         Return returnBitmap
@@ -434,8 +438,10 @@ Module IconMod
             ' Image's lifetime, so it must not be closed while the thumbnail is in use.
             ms = New MemoryStream(tArray.Length)
             ms.Write(tArray, 0, tArray.Length)
+            ms.Position = 0
             Return Image.FromStream(ms)
         Catch ex As Exception
+            If fs1 IsNot Nothing Then fs1.Close()
             ' On any error a message box is shown and Nothing is returned, the same as when no
             ' thumbnail tag exists.
             MsgBox("THUMB " & ex.Message)

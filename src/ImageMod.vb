@@ -30,7 +30,7 @@ Module ImageMod
         theImage.Save(ms, jpgEncoder, myEncoderParameters)
 
 
-        ReDim data(ms.Length)
+        ReDim data(ms.Length - 1)
 
         ' Save leaves the stream position at the end, so it is rewound before Read.
         ms.Position = 0

@@ -75,10 +75,11 @@ Module ServiceConnection
 
     Public Sub connectToService()
 
-        ' Disconnect(True) allows the socket to be reused, and the pause lets the old connection
-        ' close before a new socket is created.
+        ' A connected socket is disconnected and the old socket closed, and the pause lets the old
+        ' connection close before a new socket is created.
         If Not remoteUIClient Is Nothing Then
-            remoteUIClient.Disconnect(True)
+            If remoteUIClient.Connected Then remoteUIClient.Disconnect(True)
+            remoteUIClient.Close()
             Thread.Sleep(5000)
             remoteUIClient = Nothing
         End If
@@ -141,7 +142,7 @@ Module ServiceConnection
                 SocketOptionName.Linger, lingerSetting)
 
             'allow the address to be reused
-            helperListener.SetSocketOption(SocketOptionLevel.IP, SocketOptionName.ReuseAddress, True)
+            helperListener.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, True)
 
             'turn of nagle
             helperListener.NoDelay = True
@@ -153,11 +154,12 @@ Module ServiceConnection
             ' Binding to loopback only means the helper must run on this machine.
             helperListener.Bind(bindEndPoint)
             helperListener.Listen(10)
-            ' Any failure here, such as port 9999 already in use, is swallowed. No helper can then
-            ' connect, and sendToRemoteUI returns False.
+            ' Any failure here, such as port 9999 already in use, is swallowed and the socket
+            ' closed. No helper can then connect, and sendToRemoteUI returns False.
             helperListener.BeginAccept(AddressOf helperConnectionRequest, helperListener)
 
         Catch excHS As Exception
+            helperListener.Close()
         End Try
 
     End Sub
@@ -190,7 +192,9 @@ Module ServiceConnection
             handler.NoDelay = True
 
             'add the connection to the list
-            helperHandlers.Add(helperState)
+            SyncLock helperHandlers
+                helperHandlers.Add(helperState)
+            End SyncLock
 
         Catch excUniq As ObjectDisposedException
             'Server was closed
@@ -211,7 +215,8 @@ Module ServiceConnection
             Try
                 Dim bytesRead As Integer = handler.EndReceive(ar)
                 If bytesRead > 0 Then
-
+                    ' Whatever the helper sends is not used; reading on is how its close is seen.
+                    handler.BeginReceive(state.buffer, 0, 16, SocketFlags.None, AddressOf helperDataArrival, state)
                 Else
                     ' A zero-byte read means the helper closed its end, so its entry is dropped
                     ' and the socket is closed.
@@ -221,6 +226,7 @@ Module ServiceConnection
                 End If
             Catch exc As Exception
                 removeHandlerSocket(state.socketID)
+                handler.Close()
             End Try
         End If
     End Sub
@@ -229,12 +235,14 @@ Module ServiceConnection
         ' Exit For right after Remove is required: continuing a For Each over a List after
         ' changing it throws InvalidOperationException. Only the first entry with a matching
         ' socketID is removed.
-        For Each mySocket As StateObject In helperHandlers
-            If mySocket.socketID = socketID Then
-                helperHandlers.Remove(mySocket)
-                Exit For
-            End If
-        Next
+        SyncLock helperHandlers
+            For Each mySocket As StateObject In helperHandlers
+                If mySocket.socketID = socketID Then
+                    helperHandlers.Remove(mySocket)
+                    Exit For
+                End If
+            Next
+        End SyncLock
     End Sub
 
     Public Sub exitService()
@@ -262,18 +270,20 @@ Module ServiceConnection
     End Function
 
     Public Function sendToRemoteUI(ByVal msg As String) As Boolean
-        If helperHandlers.Count > 0 Then
-            ' The most recently accepted helper connection is the one used, because new
-            ' connections are appended to the end of helperHandlers. True only means a send was
-            ' started on a connected socket, not that the helper received it.
-            Dim handler As Socket = helperHandlers(helperHandlers.Count - 1).workSocket
-            If Not handler Is Nothing Then
-                If handler.Connected Then
-                    Send(handler, msg)
-                    Return True
+        SyncLock helperHandlers
+            If helperHandlers.Count > 0 Then
+                ' The most recently accepted helper connection is the one used, because new
+                ' connections are appended to the end of helperHandlers. True only means a send was
+                ' started on a connected socket, not that the helper received it.
+                Dim handler As Socket = helperHandlers(helperHandlers.Count - 1).workSocket
+                If Not handler Is Nothing Then
+                    If handler.Connected Then
+                        Send(handler, msg)
+                        Return True
+                    End If
                 End If
             End If
-        End If
+        End SyncLock
         Return False
     End Function
 
@@ -315,6 +325,7 @@ Module ServiceConnection
             sender.Connect(localEndPoint)
         Catch exc As Exception
             MsgBox(exc.Message())
+            sender.Close()
             Return
         End Try
 
@@ -375,7 +386,7 @@ Module ServiceConnection
             ' Begin sending the data to the remote device.
             client.BeginSend(byteData, 0, byteData.Length, 0, New AsyncCallback(AddressOf ServiceSendCallback), client)
         Catch _Exception As Exception
-
+            killedSystemServerInstance = True
         End Try
     End Sub
     Public Sub ServiceSendCallback(ByVal ar As IAsyncResult)
@@ -386,6 +397,7 @@ Module ServiceConnection
             Dim bytesSent As Integer = client.EndSend(ar)
             ' Signal that all bytes have been sent.
             client.Disconnect(True)
+            client.Close()
             killedSystemServerInstance = True
         Catch exSendCallback As Exception
             killedSystemServerInstance = True
@@ -497,8 +509,8 @@ Module ServiceConnection
             ' Only the first matching process is acted on, because the loop exits after one pass.
             For i As Integer = 0 To Processes.Length - 1
                 Processes(i).CloseMainWindow()
-                Processes(i).Close()
                 Processes(i).Kill()
+                Processes(i).Close()
                 Exit For
             Next
         End If

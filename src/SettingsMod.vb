@@ -234,15 +234,15 @@ Module SettingsMod
                     keyMap.setValue("Active", activeMap("Active"))
                 End If
                 currentKeys.setValue(keyEnum.Current, keyMap)
-                ' A ModifiedDate that does not parse jumps to L0, so that entry leaves maxDate
-                ' unchanged. It has already been merged into currentKeys above, so it is still
-                ' saved.
-                On Error GoTo L0
-                'find the largest date
-                If DateTime.Parse(CStr(keyMap("ModifiedDate"))) >= DateTime.Parse(maxDate) Then
-                    maxDate = CStr(keyMap("ModifiedDate"))
-                End If
-L0:
+                ' A ModifiedDate that does not parse leaves maxDate unchanged. That entry has already
+                ' been merged into currentKeys above, so it is still saved.
+                Try
+                    'find the largest date
+                    If DateTime.Parse(CStr(keyMap("ModifiedDate"))) >= DateTime.Parse(maxDate) Then
+                        maxDate = CStr(keyMap("ModifiedDate"))
+                    End If
+                Catch ex As Exception
+                End Try
             End While
             ' The date is saved before the merged remotes. If saving the remotes fails, the next
             ' check still starts from this date.

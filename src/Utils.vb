@@ -103,7 +103,7 @@ Module Utils
             Dim retVal As String = path.Substring(path.LastIndexOf("\") + 1)
             If ignoreExtention Then
                 Dim pt As Integer = retVal.LastIndexOf(".")
-                If pt > 1 Then
+                If pt > 0 Then
                     retVal = retVal.Substring(0, pt)
                 End If
             End If
@@ -223,6 +223,7 @@ Module Utils
                         Exit While
                     End If
                 End While
+                p.Dispose()
                 If Not withOutput Then
                     Return ""
                 Else
@@ -394,7 +395,7 @@ L1:
         buff = buff.Replace("%APPDATA%", Environ("appdata"))
         Return buff
     End Function
-    Function SaveTextToFile(ByVal strData As String, ByVal FullPath As String, Optional ByVal ErrInfo As String = "") As Boolean
+    Function SaveTextToFile(ByVal strData As String, ByVal FullPath As String, Optional ByRef ErrInfo As String = "") As Boolean
         Dim bAns As Boolean = False
         Try
             Dim objReader As System.IO.StreamWriter
@@ -423,7 +424,7 @@ L1:
         Dim randomClass As Random, s As String, i As Integer
         randomClass = New Random()
         s = ""
-        For i = 0 To intLen
+        For i = 0 To intLen - 1
             s &= Chr(Int(26 * randomClass.NextDouble() + 65))
         Next i
         Return s
@@ -553,7 +554,7 @@ L1:
                     Case 1
                         Return "7"
                     Case Else
-                        Return "Vista"
+                        Return "7"
                 End Select
             Case Else
                 Return "Unknown"
@@ -606,7 +607,7 @@ L1:
                         End Select
                 End Select
         End Select
-        Return "7"
+        Return myOSVersion
     End Function
     Function getApplicationsDirectory() As String
         Dim od As String = GetOSVersion()
@@ -634,7 +635,7 @@ L1:
     Public Sub writeRegKey(ByVal subkey As String, ByVal name As String, ByVal value As String)
         Dim regMFA As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software", True)
         Dim regApp As Microsoft.Win32.RegistryKey = regMFA.OpenSubKey(subkey)
-        If IsNothing(regApp) Then regMFA.CreateSubKey(subkey)
+        If IsNothing(regApp) Then regMFA.CreateSubKey(subkey).Close() Else regApp.Close()
         regApp = regMFA.OpenSubKey(subkey, True)
         If Not IsNothing(regApp) Then regApp.SetValue(name, value)
         regMFA.Close()

@@ -27,7 +27,12 @@ Public Class clsKeySettings
         Return currentKeySettings
     End Function
 
+    ''' <summary>
+    ''' Empties every box and starts a new map, so a program added after another does not write
+    ''' into the other's settings.
+    ''' </summary>
     Public Sub clearAll()
+        currentKeySettings = New HashMap
         For Each txtBox As TextBox In fieldMapping.Values
             txtBox.Text = ""
         Next

@@ -208,10 +208,10 @@ Public Class clsMediaInterface
 
     Public Sub checkForMediaProcess(ByVal processName As String)
         If (processName.ToLower() = "spotify") Then
-            isSpotifyRunning = False
+            isSpotifyRunning = True
         End If
         If (processName.ToLower() = "itunes") Then
-            isItunesRunning = False
+            isItunesRunning = True
         End If
     End Sub
 
@@ -410,13 +410,18 @@ Public Class clsMediaInterface
             End If
         Catch ex As Exception
             ' A failure in the comparison re-reads every field and forces a track update, so the
-            ' client still gets fresh values.
-            isMediaPlaying = (iTunesApp.PlayerState = ITPlayerState.ITPlayerStatePlaying)
-            trackName = iTunesApp.CurrentTrack.Name
-            trackNumber = iTunesApp.CurrentTrack.TrackNumber
-            trackDuration = iTunesApp.CurrentTrack.Duration
-            trackPosition = iTunesApp.PlayerPosition()
-            trackUpdated = True
+            ' client still gets fresh values. When iTunes fails again, this poll ends here and the
+            ' next one tries again.
+            Try
+                isMediaPlaying = (iTunesApp.PlayerState = ITPlayerState.ITPlayerStatePlaying)
+                trackName = iTunesApp.CurrentTrack.Name
+                trackNumber = iTunesApp.CurrentTrack.TrackNumber
+                trackDuration = iTunesApp.CurrentTrack.Duration
+                trackPosition = iTunesApp.PlayerPosition()
+                trackUpdated = True
+            Catch retryEx As Exception
+                Return
+            End Try
         End Try
 
 
@@ -672,16 +677,17 @@ Public Class clsMediaInterface
         If spotifyObject Is Nothing Then
 
             spotifyObject = createSpotifyObject()
+            If spotifyObject Is Nothing Then Return Nothing
 
-            ' If Connect fails, spotifyObject stays assigned but the handlers stay Nothing. Later
-            ' calls then return the object, which is why every caller also checks
-            ' spotifyMusicHandler.
+            ' If Connect fails, the object is dropped, so the next call creates and connects a new
+            ' one, for example once Spotify has finished starting.
             Dim success As Boolean = spotifyObject.Connect()
 
             If success Then
                 spotifyMusicHandler = spotifyObject.GetMusicHandler()
                 spotifyEventHandler = spotifyObject.GetEventHandler()
             Else
+                spotifyObject = Nothing
                 Return Nothing
             End If
 

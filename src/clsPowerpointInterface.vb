@@ -268,7 +268,14 @@ skip:
 
         exportPresentationSlide(slideIndex, tmpFile, "png", targetSlideSize.Width, targetSlideSize.Height)
         Dim imap2 As Bitmap
-        imap2 = Image.FromFile(tmpFile)
+        Try
+            imap2 = Image.FromFile(tmpFile)
+        Catch ex As Exception
+            ' The slide could not be exported, so there is nothing to send.
+            Console.WriteLine("Load image " & ex.Message)
+            deleteFile(tmpFile)
+            Return
+        End Try
 
         notesStr = ""
         titleStr = ""
@@ -961,7 +968,7 @@ skip:
     Function getSlideNote(ByVal index As Integer) As String
         Dim scriptCommand As String
 
-        scriptCommand = "Dim myObj" & vbNewLine & "set myObj = CreateObject(""Powerpoint.Application"")" & vbNewLine & "myObj.ActivePresentation.Slides(" & index & ").NotesPage.Shapes.Placeholders(2).TextFrame.TextRange.Text"
+        scriptCommand = "Dim myObj" & vbNewLine & "set myObj = CreateObject(""Powerpoint.Application"")" & vbNewLine & "WScript.Echo myObj.ActivePresentation.Slides(" & index & ").NotesPage.Shapes.Placeholders(2).TextFrame.TextRange.Text"
 
         Dim outString As String
         outString = runScriptWithOutput(scriptCommand, False, False)
@@ -1011,7 +1018,7 @@ skip:
             Dim i As Integer
             ' Keys are real slide indices and hidden slides have none, so those are skipped.
             For i = 1 To totalSlides
-                If Not slideIndexHash.ContainsKey(i) Then Continue For
+                If slideIndexHash Is Nothing OrElse Not slideIndexHash.ContainsKey(i) Then Continue For
                 Dim index As String = (CType(slideIndexHash(i), String))
                 Dim title As String = (CType(slideInfoHash(i), String))
                 If outString.Length > 0 Then
@@ -1181,6 +1188,7 @@ skip:
 
             Catch ex As Exception
                 reportError(ex.Message)
+                Return False
             End Try
             myObj = Nothing
         End If

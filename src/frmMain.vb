@@ -45,6 +45,7 @@ Partial Public Class frmMain
             StartUDPReceive()
 
         Catch ex As Exception
+            showConnectionError("startUDPServer:" + ex.Message)
         End Try
 
     End Sub
@@ -65,6 +66,7 @@ Partial Public Class frmMain
 
     'Modified from: http://msdn.microsoft.com/en-us/library/5w7b7x5f(v=vs.80).aspx
     Private Sub UDPDataReceived(ByVal ar As IAsyncResult)
+        Dim receivedCount As Integer = -1
 
         Try
             ' Variable for endpoint data
@@ -72,11 +74,11 @@ Partial Public Class frmMain
             Dim remoteEP As IPEndPoint = New IPEndPoint(IPAddress.Any, 0)
             senderEndpoint = remoteEP
 
-            UDPlistener.EndReceiveFrom(ar, senderEndpoint)
+            receivedCount = UDPlistener.EndReceiveFrom(ar, senderEndpoint)
 
             Dim Buffer As [Byte]() = DirectCast(ar.AsyncState, [Byte]())
 
-            Dim receivedData As String = Encoding.ASCII.GetString(Buffer, 0, Buffer.Length)
+            Dim receivedData As String = Encoding.ASCII.GetString(Buffer, 0, receivedCount)
 
             If strLeft(receivedData, 7) = "PINGUDP" Then
                 Dim pongMessage As Byte() = Encoding.ASCII.GetBytes("GOTPINGUDP")
@@ -86,10 +88,12 @@ Partial Public Class frmMain
                 processCommand(receivedData)
             End If
 
-            StartUDPReceive()
-
         Catch ex As Exception
+            showConnectionError("UDPDataReceived:" + ex.Message)
         End Try
+        ' Once a datagram has come in, a failure in handling it does not stop the listening. A
+        ' closed listener receives nothing, and its receive ends here.
+        If receivedCount >= 0 Then StartUDPReceive()
     End Sub
 
     Sub sendUDPMessage(ByVal handler As Socket, ByVal message As String)
@@ -159,6 +163,9 @@ Partial Public Class frmMain
                     incomingStr = thisStateObject.getStringBuffer()
 
                     If isHTTPRequest(incomingStr) = True Then
+                        ' The rest of the request is read and dropped until the browser closes.
+                        thisStateObject.setBuff("")
+                        handler.BeginReceive(thisStateObject.buffer, 0, 16, SocketFlags.None, AddressOf dataArrival, thisStateObject)
                         Exit Sub
                     End If
 
@@ -202,9 +209,14 @@ Partial Public Class frmMain
                 End If
             Catch ex As Exception
 
-                Dim remoteEndPoint As IPEndPoint = CType(handler.RemoteEndPoint, IPEndPoint)
+                ' A socket already closed has no endpoint to read, and nothing is left to do.
+                Dim remoteEndPoint As IPEndPoint = Nothing
+                Try
+                    remoteEndPoint = CType(handler.RemoteEndPoint, IPEndPoint)
+                Catch endPointEx As ObjectDisposedException
+                End Try
 
-                If remoteEndPoint.Address.ToString() <> "127.0.0.1" Then
+                If remoteEndPoint IsNot Nothing AndAlso remoteEndPoint.Address.ToString() <> "127.0.0.1" Then
                     If handlers.ContainsKey(thisStateObject.socketID) = True Then handlers.Remove(thisStateObject.socketID)
                     Utils.debugPrint("Data receive error: " + ex.Message)
                     mainRestartServer()
@@ -224,7 +236,8 @@ Partial Public Class frmMain
             Dim tokens As String() = request.Split("/"c)
 
             'GET / HTTP/1.1
-            'A browser is trying to send a request. Send a response and close the socket
+            'A browser is trying to send a request. Send a response and end the sending side; the
+            'socket is closed when the browser closes its end
             If tokens.Length > 0 Then
                 If tokens(0).Trim() = "GET" Then
 
@@ -246,6 +259,7 @@ Partial Public Class frmMain
                                 If handler.Connected = True Then
                                     handler.Send(byteHeader, 0, byteHeader.Length, SocketFlags.None)
                                     handler.Send(byteArray, 0, byteArray.Length, SocketFlags.None)
+                                    handler.Shutdown(SocketShutdown.Send)
                                 End If
 
                             Catch
@@ -283,7 +297,7 @@ Partial Public Class frmMain
         Dim memStream As New MemoryStream
         theImage.Save(memStream, jgpEncoder, myEncoderParameters)
 
-        ReDim myByteData(CInt(memStream.Length))
+        ReDim myByteData(CInt(memStream.Length) - 1)
         memStream.Position = 0
         memStream.Read(myByteData, 0, CInt(memStream.Length))
         sendFileToClient(myByteData, filename)
@@ -658,8 +672,8 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub executeCommand(ByVal command As String)
-        ' A datagram carries its end marker and the unused rest of its buffer.
-        command = command.Replace(EOFChar, "").TrimEnd(Chr(0))
+        ' A datagram carries its end marker.
+        command = command.Replace(EOFChar, "")
         Dim fields() As String = Split(command, EORChar)
         Dim field = Function(index As Integer) If(index < fields.Length, fields(index), "")
 

@@ -378,18 +378,18 @@ Public Class frmMediaKeys
         'open de file version info
         fileDetails = FileVersionInfo.GetVersionInfo(OpenFileDialog1.FileName)
 
-        'fetch file name from path
-        Me.currentTitle = GetFileNameFromPath(OpenFileDialog1.FileName, True)
-        Me.currentPath = OpenFileDialog1.FileName
-
         ' A file with no version resource gives a Nothing FileDescription, so the user is told and
-        ' the add stops here.
+        ' the add stops here, before the current program is replaced.
         If fileDetails.FileDescription Is Nothing Then
             MsgBox("Error getting application name")
             Exit Sub
         Else
             Me.currentDescription = fileDetails.FileDescription
         End If
+
+        'fetch file name from path
+        Me.currentTitle = GetFileNameFromPath(OpenFileDialog1.FileName, True)
+        Me.currentPath = OpenFileDialog1.FileName
 
         ' An empty description falls back to the title, so the Setup heading is never blank.
         If Me.currentDescription = "" Then Me.currentDescription = Me.currentTitle
@@ -399,6 +399,8 @@ Public Class frmMediaKeys
 
         'add file path
         Me.programProcessNames.Add(Me.currentTitle)
+        listPrograms.Items.Add(Me.currentDescription)
+        cmbPrograms.Items.Add(Me.currentDescription)
 
         Me.supressEvents = False
         Me.clearAll()
@@ -419,6 +421,8 @@ Public Class frmMediaKeys
 
             'remove from key settings
             mySettings.Remove(Me.currentTitle)
+            ' No program is current now, so Done does not store the removed one again.
+            Me.currentTitle = ""
 
             'suppress click events
             Me.supressEvents = True
@@ -427,6 +431,7 @@ Public Class frmMediaKeys
             Me.programProcessNames.Remove(thisIndex + 1)
             'remove from list
             listPrograms.Items.RemoveAt(thisIndex)
+            cmbPrograms.Items.RemoveAt(thisIndex)
             'select another item if available
             If listPrograms.Items.Count > 0 Then listPrograms.SelectedIndex = listPrograms.Items.Count - 1
 

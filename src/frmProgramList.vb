@@ -184,6 +184,8 @@ Public Class frmProgramList
         Me.Close()
     End Sub
     Private Sub listProgramsManaged_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles listProgramsManaged.ItemCheck
+        ' The new state is set after this event, so the selected row is saved once it has been.
+        BeginInvoke(New EventHandler(AddressOf listProgramsManaged_SelectedValueChanged), sender, e)
     End Sub
 
     Private Sub listProgramsManaged_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles listProgramsManaged.SelectedValueChanged

@@ -267,17 +267,18 @@ Public Class frmWebKeys
 
             fileLoaded = FileVersionInfo.GetVersionInfo(OpenFileDialog1.FileName)
 
-            'get the title of the program
-            currentTitle = Utils.GetFileNameFromPath(OpenFileDialog1.FileName, True)
-            currentPath = OpenFileDialog1.FileName
-            ' A missing version description aborts the add; an empty one falls back to the title
-            ' taken from the file name.
+            ' A missing version description aborts the add before the current program is
+            ' replaced; an empty one falls back to the title taken from the file name.
             If (fileLoaded.FileDescription Is Nothing) Then
                 MsgBox("Error getting application name")
                 Return
             Else
                 currentDescription = fileLoaded.FileDescription
             End If
+
+            'get the title of the program
+            currentTitle = Utils.GetFileNameFromPath(OpenFileDialog1.FileName, True)
+            currentPath = OpenFileDialog1.FileName
 
             If (currentDescription = "") Then
                 currentDescription = currentTitle
@@ -306,6 +307,8 @@ Public Class frmWebKeys
 
         If (mySettings.ContainsKey(currentTitle)) Then
             mySettings.Remove(currentTitle)
+            ' No program is current now, so Done does not store the removed one again.
+            currentTitle = ""
             supressEvents = True
             ' The list entry goes before the combo item, because RemoveAt changes SelectedIndex.
             programProcessNames.Remove(cmbPrograms.SelectedIndex + 1)

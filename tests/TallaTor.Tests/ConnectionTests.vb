@@ -62,13 +62,17 @@ Public Class ConnectionTests
     End Sub
 
     <Fact>
-    Public Sub PingOnTheUdpPortIsAnswered()
-        Using udp As New UdpClient()
+    Public Sub PingAndCommandsOnTheUdpPortAreTaken()
+        Using udp As New UdpClient(), client As TestClient = server.Connected()
             udp.Client.ReceiveTimeout = 5000
             Dim ping As Byte() = Encoding.ASCII.GetBytes("PINGUDP" & ChrW(4))
             udp.Send(ping, ping.Length, "127.0.0.1", ServerFixture.PORT + 1)
             Dim from As New IPEndPoint(IPAddress.Any, 0)
             Assert.Equal("GOTPINGUDP", Encoding.ASCII.GetString(udp.Receive(from)))
+            ' A command datagram is read as long as it is, not as long as the buffer.
+            Dim key As Byte() = Encoding.ASCII.GetBytes("KEY" & ChrW(30) & "a" & ChrW(4))
+            udp.Send(key, key.Length, "127.0.0.1", ServerFixture.PORT + 1)
+            Assert.Equal("KEY_EVENT|a||0", server.Helper.NextEvent())
         End Using
     End Sub
 

@@ -13,9 +13,14 @@ Public Class MediaPresentationTests
         Dim player As String = Path.Combine(server.DataDir, "Spotify")
         File.Copy("/bin/sleep", player, True)
         Process.Start("chmod", "+x """ & player & """").WaitForExit()
+        ' Spotify still starting: the first connect finds no tracks, a later one does.
+        Dim tracks As String = Path.Combine(server.DataDir, "tracks.txt")
+        File.Move(tracks, tracks & ".later")
         Dim spotify As Process = Process.Start(player, "120")
         Try
             Using client As TestClient = server.Connected()
+                Thread.Sleep(1500)
+                File.Move(tracks & ".later", tracks)
                 Assert.Equal({"MEDIAALBUMUPDATE", "Album A", "Artist One", "AlbumArtwork.jpg", "Spotify"}, client.Expect("MEDIAALBUMUPDATE", 10000))
                 Using artwork As Image = Image.FromStream(New MemoryStream(client.Files("AlbumArtwork.jpg")))
                     Assert.Equal(640, artwork.Width)
@@ -49,6 +54,7 @@ Public Class MediaPresentationTests
             client.Send("PRESENTATIONNEXT")
             Assert.Equal({"PRESENTATIONSWITCHSLIDE", "2", "3"}, client.Expect("PRESENTATIONSWITCHSLIDE", 10000))
 
+            client.Send("PRESENTATIONSLIDEINFO", "9")
             client.Send("PRESENTATIONSLIDEINFO", "2")
             Assert.Equal("2" & US & "3" & US & "Three points" & US & "Agenda" & US & "Slide2.jpg" & US & "0", client.Expect("PRESENTATIONSLIDEINFO")(1))
             Using slide As Image = Image.FromStream(New MemoryStream(client.Files("Slide2.jpg")))
@@ -58,6 +64,12 @@ Public Class MediaPresentationTests
             client.Send("PRESENTATIONSLIDELIST")
             Assert.Equal(String.Join(ChrW(29), "1" & US & "Welcome", "2" & US & "Agenda", "3" & US & "Wrap up"), client.Expect("PRESENTATIONSLIDELIST")(1))
 
+            client.Send("PRESENTATIONSWITCHSLIDE", "0")
+            Assert.Equal({"0", "0"}, client.Expect("PRESENTATIONSWITCHSLIDE", 10000).Skip(1).Take(2))
+            ' With the show ended there is no list, and the next show is still followed.
+            client.Send("PRESENTATIONSLIDELIST")
+            client.Send("PRESENTATIONSWITCHSLIDE", "1")
+            Assert.Equal({"PRESENTATIONSWITCHSLIDE", "1", "3"}, client.Expect("PRESENTATIONSWITCHSLIDE", 20000))
             client.Send("PRESENTATIONSWITCHSLIDE", "0")
             Assert.Equal({"0", "0"}, client.Expect("PRESENTATIONSWITCHSLIDE", 10000).Skip(1).Take(2))
             client.Send("OPTION", "PRESENTATION", "0")

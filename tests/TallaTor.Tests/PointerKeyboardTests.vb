@@ -66,6 +66,20 @@ Public Class PointerKeyboardTests
     End Sub
 
     <Fact>
+    Public Sub AnInputHelperThatSendsAndLeavesIsDropped()
+        Using client As TestClient = server.Connected()
+            Using other As New Net.Sockets.TcpClient("127.0.0.1", 9999)
+                Assert.True(server.Eventually(Function() getServiceConnectionCount() = 2))
+                other.GetStream().Write({65}, 0, 1)
+                Thread.Sleep(300)
+            End Using
+            Assert.True(server.Eventually(Function() getServiceConnectionCount() = 1))
+            client.Send("KEY", "q", "")
+            Assert.Equal("KEY_EVENT|q||0", server.Helper.NextEvent())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub KeysGoOutWithModifiersAndTheNonUSKeyboardFlag()
         Using client As TestClient = server.Connected()
             client.Send("KEY", "a", "CTRL")

@@ -96,6 +96,72 @@ Public Class RemotesTests
     End Sub
 
     <Fact>
+    Public Sub MediaAndWebEditorsAddAndRemovePrograms()
+        server.CloseDialogs()
+        Dim programs As New HashMap
+        programs.setValue("player", setSettingForMediaApp("player", "space", "", "", "", "", "", "", "", False, "/opt/player.exe", "Player"))
+        programs.setValue("browser", setSettingForWebApp("browser", "", "", "Alt+Left", "", "", "", "", "", "", "", "/opt/browser.exe", "Browser"))
+        saveSettingsForKey("ProgramKeys", programs)
+        Dim folder As String = Path.Combine(server.DataDir, "editors")
+        Directory.CreateDirectory(folder)
+        Dim unnamed As String = Path.Combine(folder, "unnamed.exe")
+        File.WriteAllText(unnamed, "no version description")
+        Dim tuner As String = Path.Combine(folder, "tuner.exe")
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TallaTor.exe"), tuner, True)
+        Dim mediaEditor As Func(Of FileDialog) = Function() Application.OpenForms.OfType(Of frmMediaKeys)().First().OpenFileDialog1
+
+        appChange("player", "Player")
+        server.StartCall("cmdShowMediaKeys_Click", Nothing, EventArgs.Empty)
+        server.InDialog(Of frmMediaKeys)(Sub(editor)
+                                             editor.GroupBox2.Visible = True
+                                             editor.listPrograms.SelectedItem = "Player"
+                                             editor.cmdRemove.PerformClick()
+                                             editor.BeginInvoke(New Action(AddressOf editor.cmdAdd.PerformClick))
+                                         End Sub)
+        pickFile(mediaEditor, unnamed)
+        Assert.Equal("Error getting application name", server.AnswerMessageBox(DialogResult.OK))
+        server.InDialog(Of frmMediaKeys)(Sub(editor) editor.BeginInvoke(New Action(AddressOf editor.cmdAdd.PerformClick)))
+        pickFile(mediaEditor, tuner)
+        Assert.Equal({"TallaTor"}, server.WithDialog(Of frmMediaKeys, String())(Function(editor)
+                                                                                    Dim listed As String() = editor.listPrograms.Items.Cast(Of Object)().Select(Function(item) CStr(item)).ToArray()
+                                                                                    editor.cmdDone.PerformClick()
+                                                                                    Return listed
+                                                                                End Function))
+        Dim saved As HashMap = getSettingsForKey("ProgramKeys")
+        Assert.False(saved.ContainsKey("player"))
+        Assert.False(saved.ContainsKey(GetFileNameFromPath(unnamed, True)))
+        Assert.Equal("TallaTor", CType(saved(GetFileNameFromPath(tuner, True)), HashMap)("DESCRIPTION"))
+
+        appChange("browser", "Browser")
+        server.StartCall("cmdShowWebKeys_Click", Nothing, EventArgs.Empty)
+        server.InDialog(Of frmWebKeys)(Sub(editor)
+                                           editor.GroupBox2.Visible = True
+                                           editor.cmbPrograms.SelectedItem = "Browser"
+                                           editor.cmdRemove.PerformClick()
+                                           editor.BeginInvoke(New Action(AddressOf editor.cmdAdd.PerformClick))
+                                       End Sub)
+        pickFile(Function() Application.OpenForms.OfType(Of frmWebKeys)().First().OpenFileDialog1, unnamed)
+        server.AnswerMessageBox(DialogResult.OK)
+        server.InDialog(Of frmWebKeys)(Sub(editor) editor.cmdDone.PerformClick())
+        saved = getSettingsForKey("ProgramKeys")
+        Assert.False(saved.ContainsKey("browser"))
+        Assert.False(saved.ContainsKey(GetFileNameFromPath(unnamed, True)))
+        Assert.True(saved.ContainsKey(GetFileNameFromPath(tuner, True)))
+    End Sub
+
+    ''' <summary>
+    ''' Types a file's path into the open file dialog that a click opened and presses Open.
+    ''' </summary>
+    Private Sub pickFile(ByVal chooser As Func(Of FileDialog), ByVal fileName As String)
+        server.WithDialog(Of Form, Boolean)(Function(dialog)
+                                                Dim part = Function(name As String) GetType(FileDialog).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(chooser())
+                                                CType(part("fileNameComboBox"), ComboBox).Text = fileName
+                                                CType(part("openSaveButton"), Button).PerformClick()
+                                                Return True
+                                            End Function, "DialogForm")
+    End Sub
+
+    <Fact>
     Public Sub NewHotKeyDialogRefusesAnEmptyKeyAndAnEmptyScript()
         server.CloseDialogs()
         server.Ui(Sub() server.Form.BeginInvoke(New Action(Sub() Call New frmNewHotkey().ShowDialog())))
@@ -149,10 +215,9 @@ Public Class RemotesTests
         server.Press(Function() server.Form.cmdProgramSetup)
         server.InDialog(Of frmProgramList)(Sub(setup)
                                                Assert.True(setup.listProgramsManaged.GetItemChecked(0))
-                                               ' Turning a remote off is saved when its row is selected.
-                                               setup.listProgramsManaged.SelectedIndex = -1
-                                               setup.listProgramsManaged.SetItemChecked(0, False)
+                                               ' The selected remote is turned off.
                                                setup.listProgramsManaged.SelectedIndex = 0
+                                               setup.listProgramsManaged.SetItemChecked(0, False)
                                                setup.listPrograms.SelectedItem = "Player"
                                                setup.BeginInvoke(New Action(AddressOf setup.cmdRemove.PerformClick))
                                            End Sub)

@@ -81,6 +81,23 @@ Public Class SettingsWindowTests
     End Sub
 
     <Fact>
+    Public Sub DisablingUacAccessStopsAWatcherRunningAsAProcess()
+        server.CloseDialogs()
+        Dim watcherProgram As String = Path.Combine(server.DataDir, "Desktop Watcher")
+        File.Copy("/bin/sleep", watcherProgram, True)
+        Dim watcher As Process = Process.Start(watcherProgram, "60")
+        Try
+            server.Ui(Sub() server.Form.mnuStartStopService.Checked = True)
+            server.Press(Function() server.Form.mnuStartStopService)
+            Assert.Contains("disable UAC access", server.AnswerMessageBox(DialogResult.Yes))
+            Assert.Equal("UAC access has been disabled", server.AnswerMessageBox(DialogResult.OK))
+            Assert.True(watcher.WaitForExit(5000))
+        Finally
+            If Not watcher.HasExited Then watcher.Kill()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CheckForUpdatesOffersANewerVersionOnceAndThenSaysUpToDate()
         server.CloseDialogs()
         TallaTor.My.MySettings.Default.SkipUpdate = ""
