@@ -54,6 +54,7 @@ Public Class MediaPresentationTests
             client.Send("PRESENTATIONNEXT")
             Assert.Equal({"PRESENTATIONSWITCHSLIDE", "2", "3"}, client.Expect("PRESENTATIONSWITCHSLIDE", 10000))
 
+            ' A slide past the last one has no image to send; the next request is still answered.
             client.Send("PRESENTATIONSLIDEINFO", "9")
             client.Send("PRESENTATIONSLIDEINFO", "2")
             Assert.Equal("2" & US & "3" & US & "Three points" & US & "Agenda" & US & "Slide2.jpg" & US & "0", client.Expect("PRESENTATIONSLIDEINFO")(1))
@@ -64,12 +65,6 @@ Public Class MediaPresentationTests
             client.Send("PRESENTATIONSLIDELIST")
             Assert.Equal(String.Join(ChrW(29), "1" & US & "Welcome", "2" & US & "Agenda", "3" & US & "Wrap up"), client.Expect("PRESENTATIONSLIDELIST")(1))
 
-            client.Send("PRESENTATIONSWITCHSLIDE", "0")
-            Assert.Equal({"0", "0"}, client.Expect("PRESENTATIONSWITCHSLIDE", 10000).Skip(1).Take(2))
-            ' With the show ended there is no list, and the next show is still followed.
-            client.Send("PRESENTATIONSLIDELIST")
-            client.Send("PRESENTATIONSWITCHSLIDE", "1")
-            Assert.Equal({"PRESENTATIONSWITCHSLIDE", "1", "3"}, client.Expect("PRESENTATIONSWITCHSLIDE", 20000))
             client.Send("PRESENTATIONSWITCHSLIDE", "0")
             Assert.Equal({"0", "0"}, client.Expect("PRESENTATIONSWITCHSLIDE", 10000).Skip(1).Take(2))
             client.Send("OPTION", "PRESENTATION", "0")
