@@ -26,7 +26,7 @@ Module IconMod
     Private Const SHGFI_LARGEICON As Integer = &H0
     Private Const SHGFI_SYSICONINDEX As UInteger = &H4000UI
     ''' <summary>
-    ''' Same property id that GetThumbnail checks as the literal 20507.
+    ''' The property id of the thumbnail that GetThumbnail reads.
     ''' </summary>
     Private Const THUMBNAIL_DATA As Integer = 20507
 
@@ -414,7 +414,7 @@ Module IconMod
             img = Image.FromStream(fs1, False, False)
             Dim hasThumbnail As Boolean = False
             For i As Integer = 0 To img.PropertyIdList.Length - 1
-                If img.PropertyIdList(i) = 20507 Then
+                If img.PropertyIdList(i) = THUMBNAIL_DATA Then
                     hasThumbnail = True
                     Exit For
                 End If
@@ -427,7 +427,7 @@ Module IconMod
             End If
             ' The property is read before the stream is closed and the image disposed, because the
             ' Image reads from fs1 while it is alive.
-            Dim myProp As PropertyItem = img.GetPropertyItem(20507)
+            Dim myProp As PropertyItem = img.GetPropertyItem(THUMBNAIL_DATA)
             fs1.Close()
             img.Dispose()
 

@@ -239,16 +239,16 @@ skip:
             ' Rebuilt on each call from connectedDeviceTypeID.
             targetSlideSize = New Size
             'determine pixelscale based on current size
-            If connectedDeviceTypeID = 1 Then
+            If connectedDeviceTypeID = deviceTypeID.PHONE_TYPE_ID Then
                 targetSlideSize.Width = 320
-            ElseIf connectedDeviceTypeID = 2 Then
+            ElseIf connectedDeviceTypeID = deviceTypeID.PHONE_HIGH_TYPE_ID Then
                 targetSlideSize.Width = 640
-            ElseIf connectedDeviceTypeID = 3 Then
+            ElseIf connectedDeviceTypeID = deviceTypeID.TABLET_TYPE_ID Then
                 targetSlideSize.Width = 640
-            ElseIf connectedDeviceTypeID = 4 Then
+            ElseIf connectedDeviceTypeID = deviceTypeID.TABLET_HIGH_TYPE_ID Then
                 targetSlideSize.Width = 720
             End If
-            ' Height keeps the slide's aspect ratio. A 1280x720 slide on device 1 gives 320 * 720
+            ' Height keeps the slide's aspect ratio. A 1280x720 slide on a phone gives 320 * 720
             ' / 1280 = 180.
             targetSlideSize.Height = (targetSlideSize.Width * slideSize.Height) / (slideSize.Width)
 
@@ -267,9 +267,9 @@ skip:
 
 
         exportPresentationSlide(slideIndex, tmpFile, "png", targetSlideSize.Width, targetSlideSize.Height)
-        Dim imap2 As Bitmap
+        Dim slideImage As Bitmap
         Try
-            imap2 = Image.FromFile(tmpFile)
+            slideImage = Image.FromFile(tmpFile)
         Catch ex As Exception
             ' The slide could not be exported, so there is nothing to send.
             Console.WriteLine("Load image " & ex.Message)
@@ -290,7 +290,7 @@ skip:
         screenFileName = "Slide" & index & ".jpg"
 
         imageData = Nothing
-        ImageMod.setJPEGDataFromImage(CType(imap2, Image), imageData)
+        ImageMod.setJPEGDataFromImage(slideImage, imageData)
         If imageData.Length > 0 Then
             ' The image is sent before the info record that names it in screenFileName.
             sendFile(imageData, screenFileName)
@@ -309,7 +309,7 @@ skip:
 
         ' Image.FromFile keeps the file locked until the image is disposed, so disposal must come
         ' before the delete.
-        imap2.Dispose()
+        slideImage.Dispose()
 
         If File.Exists(tmpFile) Then
             File.Delete(tmpFile)
