@@ -277,11 +277,11 @@ Module IconMod
             Dim i As Integer = 0
             ' Each index keeps the last image of its exact size, so a later duplicate size wins
             ' over an earlier one.
-            For Each thisArray In allIcons
-                If thisArray.Width = 48 And thisArray.Height = 48 Then largeIconSizeIndex = i
-                If thisArray.Width = 64 And thisArray.Height = 64 Then hugeIconSizeIndex = i
-                If thisArray.Width = 128 And thisArray.Height = 128 Then extraLargeIconSizeIndex = i
-                If thisArray.Width = 256 And thisArray.Height = 256 Then extraHugeIconSizeIndex = i
+            For Each thisIcon In allIcons
+                If thisIcon.Width = 48 And thisIcon.Height = 48 Then largeIconSizeIndex = i
+                If thisIcon.Width = 64 And thisIcon.Height = 64 Then hugeIconSizeIndex = i
+                If thisIcon.Width = 128 And thisIcon.Height = 128 Then extraLargeIconSizeIndex = i
+                If thisIcon.Width = 256 And thisIcon.Height = 256 Then extraHugeIconSizeIndex = i
 
                 i = i + 1
             Next

@@ -9,7 +9,7 @@ Public Class KeyboardController
     ''' case, and the modifiers as CTRL, ALT, SHIFT and OPT (the Windows key) joined by "+" in the
     ''' order given. Click, Minimize and Maximize do what they name.
     ''' </summary>
-    Public Shared Sub sendFromattedKeys(ByVal keyString As String)
+    Public Shared Sub sendFormattedKeys(ByVal keyString As String)
         If keyString Is Nothing OrElse keyString = "" Then Return
         Dim key As String = ""
         Dim modifiers As String = ""

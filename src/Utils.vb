@@ -398,10 +398,10 @@ L1:
     Function SaveTextToFile(ByVal strData As String, ByVal FullPath As String, Optional ByRef ErrInfo As String = "") As Boolean
         Dim bAns As Boolean = False
         Try
-            Dim objReader As System.IO.StreamWriter
-            objReader = New System.IO.StreamWriter(FullPath)
-            objReader.Write(strData)
-            objReader.Close()
+            Dim objWriter As System.IO.StreamWriter
+            objWriter = New System.IO.StreamWriter(FullPath)
+            objWriter.Write(strData)
+            objWriter.Close()
             bAns = True
         Catch Ex As Exception
             ErrInfo = Ex.Message
@@ -492,8 +492,7 @@ L1:
         Dim ByteSourceText() As Byte = ue.GetBytes(SourceText)
         Dim Md5 As New MD5CryptoServiceProvider()
         Dim ByteHash() As Byte = Md5.ComputeHash(ByteSourceText)
-        Dim ret As String = Convert.ToBase64String(ByteHash).Replace("/", "")
-        Return ret
+        Return Convert.ToBase64String(ByteHash).Replace("/", "")
 
     End Function
 

@@ -441,24 +441,24 @@ Public Class clsMediaInterface
 
                 If iTA.Count > 0 Then
 
-                    Dim i As IITArtwork
+                    Dim artwork As IITArtwork
                     ' This artwork collection is indexed from 1, so Item(1) is the first image.
-                    i = iTA.Item(1)
+                    artwork = iTA.Item(1)
 
-                    If (i IsNot Nothing) Then
+                    If (artwork IsNot Nothing) Then
                         ' The artwork is written over a new temp file. Image.FromFile keeps that
                         ' file open for as long as the image is alive.
                         Dim tempFileName As String = IO.Path.GetTempFileName()
 
-                        i.SaveArtworkToFile(tempFileName)
+                        artwork.SaveArtworkToFile(tempFileName)
 
                         ' Formats other than these three leave artworkFormat at its previous
                         ' value.
-                        If (i.Format = ITArtworkFormat.ITArtworkFormatJPEG) Then
+                        If (artwork.Format = ITArtworkFormat.ITArtworkFormatJPEG) Then
                             artworkFormat = "jpg"
-                        ElseIf (i.Format = ITArtworkFormat.ITArtworkFormatPNG) Then
+                        ElseIf (artwork.Format = ITArtworkFormat.ITArtworkFormatPNG) Then
                             artworkFormat = "png"
-                        ElseIf (i.Format = ITArtworkFormat.ITArtworkFormatBMP) Then
+                        ElseIf (artwork.Format = ITArtworkFormat.ITArtworkFormatBMP) Then
                             artworkFormat = "bmp"
                         End If
 

@@ -559,7 +559,7 @@ skip:
         Return outCount
     End Function
     Function getActivePresentationCount() As String
-        Dim outString As Integer = 0
+        Dim outCount As Integer = 0
 
         If USE_SCRIPTING Then
             Dim scriptCommand As String
@@ -568,20 +568,20 @@ skip:
             Dim tmpOut As String
             tmpOut = runScriptWithOutput(scriptCommand, False, False)
             If tmpOut.Length > 0 Then
-                outString = tmpOut
+                outCount = tmpOut
             End If
 
         Else
             Try
                 Dim myObj As Object
                 myObj = createPowerpointObject
-                outString = myObj.ActivePresentation.Slides.count
+                outCount = myObj.ActivePresentation.Slides.count
                 myObj = Nothing
             Catch ex As Exception
                 reportError(ex.Message)
             End Try
         End If
-        Return outString
+        Return outCount
 
     End Function
     ''' <summary>
@@ -734,12 +734,12 @@ skip:
                 If (outString.Length > 0) Then
 
 
-                    Dim index0 As String() = outString.Split("|")
-                    If index0.Length = 4 Then
-                        withVisibleSlides = index0(0)
-                        adjustedIndex = index0(1)
-                        totalSlides = index0(2)
-                        index = index0(3)
+                    Dim fields As String() = outString.Split("|")
+                    If fields.Length = 4 Then
+                        withVisibleSlides = fields(0)
+                        adjustedIndex = fields(1)
+                        totalSlides = fields(2)
+                        index = fields(3)
                         gotData = True
                     End If
                 End If
@@ -850,9 +850,9 @@ skip:
             indexString = runScriptWithOutput(scriptCommand, False, False)
 
             If (indexString.Length > 0) Then
-                Dim index0 As String() = indexString.Split("|")
-                If index0.Length = 2 Then
-                    realIndex = index0(1)
+                Dim fields As String() = indexString.Split("|")
+                If fields.Length = 2 Then
+                    realIndex = fields(1)
                     gotData = True
                 End If
 
@@ -919,11 +919,11 @@ skip:
             Dim outString As String
             outString = runScriptWithOutput(scriptCommand, False, False)
             If (outString.Length > 0) Then
-                Dim index0 As String() = outString.Split("|")
-                If index0.Length = 3 Then
-                    title = index0(0)
-                    notes = index0(1)
-                    frameCount = index0(2)
+                Dim fields As String() = outString.Split("|")
+                If fields.Length = 3 Then
+                    title = fields(0)
+                    notes = fields(1)
+                    frameCount = fields(2)
                     If frameCount = 0 Then
                         frameCount = 1
                     End If

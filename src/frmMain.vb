@@ -278,7 +278,7 @@ Partial Public Class frmMain
 
     Public Sub sendJpgImageToClient(ByVal theImage As Image, ByVal filename As String)
         Dim myCodecInfo As ImageCodecInfo()
-        Dim jgpEncoder As ImageCodecInfo = Nothing
+        Dim jpgEncoder As ImageCodecInfo = Nothing
         Dim myEncoderParameters As EncoderParameters
         Dim myByteData As Byte()
 
@@ -286,7 +286,7 @@ Partial Public Class frmMain
 
         For Each ici As ImageCodecInfo In myCodecInfo
             If ici.MimeType = "image/jpeg" Then
-                jgpEncoder = ici
+                jpgEncoder = ici
             End If
         Next
 
@@ -295,7 +295,7 @@ Partial Public Class frmMain
         myEncoderParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Quality, 90L)
 
         Dim memStream As New MemoryStream
-        theImage.Save(memStream, jgpEncoder, myEncoderParameters)
+        theImage.Save(memStream, jpgEncoder, myEncoderParameters)
 
         ReDim myByteData(CInt(memStream.Length) - 1)
         memStream.Position = 0
@@ -634,7 +634,7 @@ Partial Public Class frmMain
 
     Private Sub mainClientDisconnected()
         Try
-            Me.BeginInvoke(New PassThroughStartServerDelegate(AddressOf clientDisconnected))
+            Me.BeginInvoke(New PassThroughClientDisconnectedDelegate(AddressOf clientDisconnected))
         Catch ex As Exception
         End Try
     End Sub
@@ -971,7 +971,7 @@ Partial Public Class frmMain
         If stringIsCode(keyString, code) Then
             runScript(code)
         Else
-            KeyboardController.sendFromattedKeys(keyString)
+            KeyboardController.sendFormattedKeys(keyString)
         End If
     End Sub
 #End Region

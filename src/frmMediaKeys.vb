@@ -27,12 +27,12 @@ Public Class frmMediaKeys
     ''' While this is True, cmbPrograms_SelectedIndexChanged returns at once, so changes made in
     ''' code do not trigger a save.
     ''' </summary>
-    Private supressEvents As Boolean
+    Private suppressEvents As Boolean
     Private keySettingsClass As clsKeySettings
 
     Private modifyKey As String 'used in the modify key dialog to carry the arbitrary key code from the menu function
 
-    Private Sub frmHotKeys_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMediaKeys_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         loadSettings()
     End Sub
 
@@ -354,8 +354,8 @@ Public Class frmMediaKeys
     End Sub
 
     Private Sub cmbPrograms_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbPrograms.SelectedIndexChanged
-        ' Selection changes made in code are ignored while supressEvents is set.
-        If Me.supressEvents Then Exit Sub
+        ' Selection changes made in code are ignored while suppressEvents is set.
+        If Me.suppressEvents Then Exit Sub
 
         'get settings for next item
         'first, save last item ....
@@ -395,14 +395,14 @@ Public Class frmMediaKeys
         If Me.currentDescription = "" Then Me.currentDescription = Me.currentTitle
 
         'suppress click events
-        Me.supressEvents = True
+        Me.suppressEvents = True
 
         'add file path
         Me.programProcessNames.Add(Me.currentTitle)
         listPrograms.Items.Add(Me.currentDescription)
         cmbPrograms.Items.Add(Me.currentDescription)
 
-        Me.supressEvents = False
+        Me.suppressEvents = False
         Me.clearAll()
     End Sub
 
@@ -425,7 +425,7 @@ Public Class frmMediaKeys
             Me.currentTitle = ""
 
             'suppress click events
-            Me.supressEvents = True
+            Me.suppressEvents = True
 
             'remove from collection and list
             Me.programProcessNames.Remove(thisIndex + 1)
@@ -435,11 +435,11 @@ Public Class frmMediaKeys
             'select another item if available
             If listPrograms.Items.Count > 0 Then listPrograms.SelectedIndex = listPrograms.Items.Count - 1
 
-            ' This is called while supressEvents is True, so the selection change above does not
+            ' This is called while suppressEvents is True, so the selection change above does not
             ' trigger a save.
             Me.loadKeysForSelectedItem()
 
-            Me.supressEvents = False
+            Me.suppressEvents = False
         End If
 
     End Sub

@@ -80,18 +80,18 @@ Public Class frmNewHotkey
     End Sub
 
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
-        Dim hasErrors As Boolean = False
+        Dim hasInput As Boolean = False
 
         If radioKeyboard.Checked Then
             If Not cmbKeys.Text = "" Then
-                hasErrors = True
+                hasInput = True
                 cmbKeys.Focus()
             Else
                 MsgBox("Please enter a key")
             End If
         ElseIf radioScript.Checked Then
             If Not txtCode.Text = "" Then
-                hasErrors = True
+                hasInput = True
                 txtCode.Focus()
             Else
                 MsgBox("Please enter a script")
@@ -100,7 +100,7 @@ Public Class frmNewHotkey
 
         ' The dialog closes, with canceled False, only when the chosen mode has non-empty input;
         ' otherwise it stays open.
-        If hasErrors Then
+        If hasInput Then
             canceled = False
             Me.Close()
         End If

@@ -12,11 +12,11 @@ Public Class frmWebKeys
     ''' Set while code changes the combo selection itself, so SelectedIndexChanged neither saves nor
     ''' loads.
     ''' </summary>
-    Dim supressEvents As Boolean
+    Dim suppressEvents As Boolean
 
     Dim keySettingsClass As clsKeySettings
 
-    Private Sub frmHotKeys_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmWebKeys_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         loadSettings()
     End Sub
     ''' <summary>
@@ -243,7 +243,7 @@ Public Class frmWebKeys
 
 
     Private Sub cmbPrograms_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbPrograms.SelectedIndexChanged
-        If (supressEvents) Then
+        If (suppressEvents) Then
             Exit Sub
         End If
 
@@ -286,11 +286,11 @@ Public Class frmWebKeys
 
             ' currentTitle already names the new program here, so letting the handler run would
             ' save the previous fields under the new title.
-            supressEvents = True
+            suppressEvents = True
             programProcessNames.Add(currentTitle)
             selectedIndex = cmbPrograms.Items.Add(currentDescription)
             cmbPrograms.SelectedIndex = selectedIndex
-            supressEvents = False
+            suppressEvents = False
 
             clearAll()
         End If
@@ -309,7 +309,7 @@ Public Class frmWebKeys
             mySettings.Remove(currentTitle)
             ' No program is current now, so Done does not store the removed one again.
             currentTitle = ""
-            supressEvents = True
+            suppressEvents = True
             ' The list entry goes before the combo item, because RemoveAt changes SelectedIndex.
             programProcessNames.Remove(cmbPrograms.SelectedIndex + 1)
             cmbPrograms.Items.RemoveAt(cmbPrograms.SelectedIndex)
@@ -319,7 +319,7 @@ Public Class frmWebKeys
                 cmbPrograms.SelectedIndex = cmbPrograms.Items.Count - 1
             End If
             loadKeysForSelectedItem()
-            supressEvents = False
+            suppressEvents = False
         End If
     End Sub
 
