@@ -354,8 +354,7 @@ Module ServiceConnection
 
         Try
             ' Establish the remote endpoint for the socket.
-            Dim port As Integer = My.Settings.ServerPort
-            Dim remoteEP As System.Net.EndPoint = New IPEndPoint(serverIP, port)
+            Dim remoteEP As System.Net.EndPoint = New IPEndPoint(serverIP, My.Settings.ServerPort)
             ' Create the socket object
             remoteUIClient = New System.Net.Sockets.Socket(System.Net.Sockets.AddressFamily.InterNetwork, System.Net.Sockets.SocketType.Stream, System.Net.Sockets.ProtocolType.Tcp)
             ' Establish the connection
@@ -384,7 +383,7 @@ Module ServiceConnection
         Dim byteData As Byte() = Encoding.UTF8.GetBytes(data)
         Try
             ' Begin sending the data to the remote device.
-            client.BeginSend(byteData, 0, byteData.Length, 0, New AsyncCallback(AddressOf ServiceSendCallback), client)
+            client.BeginSend(byteData, 0, byteData.Length, SocketFlags.None, New AsyncCallback(AddressOf ServiceSendCallback), client)
         Catch _Exception As Exception
             killedSystemServerInstance = True
         End Try

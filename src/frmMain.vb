@@ -71,8 +71,7 @@ Partial Public Class frmMain
         Try
             ' Variable for endpoint data
             Dim senderEndpoint As EndPoint
-            Dim remoteEP As IPEndPoint = New IPEndPoint(IPAddress.Any, 0)
-            senderEndpoint = remoteEP
+            senderEndpoint = New IPEndPoint(IPAddress.Any, 0)
 
             receivedCount = UDPlistener.EndReceiveFrom(ar, senderEndpoint)
 
@@ -121,8 +120,7 @@ Partial Public Class frmMain
             If Not thisStateObject.workSocket Is Nothing Then
                 Try
 
-                    Dim handler As Socket = thisStateObject.workSocket
-                    Return handler.Connected
+                    Return thisStateObject.workSocket.Connected
                 Catch ex As Exception
                     showConnectionError("isConnectedError:" + ex.Message)
                 End Try
@@ -154,8 +152,7 @@ Partial Public Class frmMain
 
                     currentStateObject = thisStateObject
 
-                    Dim anyEndpoint As IPEndPoint = New IPEndPoint(IPAddress.Any, 0)
-                    clientEndpoint = anyEndpoint
+                    clientEndpoint = New IPEndPoint(IPAddress.Any, 0)
                     Dim incomingData As String = System.Text.Encoding.UTF8.GetString(thisStateObject.buffer, 0, readChars)
 
                     thisStateObject.commitToBuffer(readChars) 'This clears out the buffer, and stores commands in the stringbuffer
@@ -188,7 +185,7 @@ Partial Public Class frmMain
 
                         For i As Integer = 0 To UBound(commands)
 
-                            If (commands(i).ToString.Length > 0) Then
+                            If (commands(i).Length > 0) Then
                                 processCommand(commands(i), thisStateObject)
                             End If
 
@@ -242,7 +239,7 @@ Partial Public Class frmMain
                 If tokens(0).Trim() = "GET" Then
 
                     Dim SendBuf As String = "<HTML><HEAD><TITLE>Success!</TITLE><meta name=""viewport"" content=""width=device-width,user-scalable=no"" /></HEAD><BODY BGCOLOR=#000000><br><br><p style=""font:12pt arial,geneva,sans-serif; text-align:center; color:green; font-weight:bold;"" >The Mobile TallaTor server running on """ & _
-                        Environment.MachineName.ToString() & _
+                        Environment.MachineName & _
                         """ was able to receive your request.</p></BODY></HTML>" + vbCrLf
                     Dim byteArray = System.Text.Encoding.Default.GetBytes(SendBuf)
                     Dim ResponseHeader As String
@@ -416,7 +413,7 @@ Partial Public Class frmMain
 
         If connectOK = True Then
             allowClientControl = True
-            sendDataToClient("CONNECTED" + EORChar + "YES" + EORChar + "WIN" + EORChar + System.Environment.MachineName.ToString + EORChar + "Welcome" + EORChar + MACAddress + EORChar & PROTOCOL_VERSION)
+            sendDataToClient("CONNECTED" + EORChar + "YES" + EORChar + "WIN" + EORChar + System.Environment.MachineName + EORChar + "Welcome" + EORChar + MACAddress + EORChar & PROTOCOL_VERSION)
             allowedIPs.setValue(clientIP, "1")
 
             currentAppName = ""
@@ -427,7 +424,7 @@ Partial Public Class frmMain
 
         Else
             allowClientControl = False
-            sendDataToClient("CONNECTED" + EORChar + "NO" + EORChar + "WIN" + EORChar + System.Environment.MachineName.ToString + EORChar + errorMessage + EORChar + MACAddress + EORChar & PROTOCOL_VERSION)
+            sendDataToClient("CONNECTED" + EORChar + "NO" + EORChar + "WIN" + EORChar + System.Environment.MachineName + EORChar + errorMessage + EORChar + MACAddress + EORChar & PROTOCOL_VERSION)
 
         End If
         If upgradeNeeded = True Then

@@ -1,7 +1,7 @@
 Imports System.Text
 
 ''' <summary>
-''' The rules the jobs rest on: settings maps and how a connection's bytes become text.
+''' The rules the program rests on: settings maps and how a connection's bytes become text.
 ''' </summary>
 Public Class RulesTests
 

@@ -10,7 +10,7 @@ Imports System.Text
 Public Class ServerFixture
     Implements IDisposable
 
-    Public Const PORT As Integer = 9099
+    Public Const PORT As Integer = frmMain.DEFAULT_SERVER_PORT
     Public Property Form As frmMain
     Public ReadOnly Helper As HelperConnection
     Public ReadOnly DataDir As String = Path.Combine(Path.GetTempPath(), "tallator-tests-" & Guid.NewGuid().ToString("N"))
